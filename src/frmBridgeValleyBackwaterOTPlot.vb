@@ -1,0 +1,63 @@
+''' <summary>
+''' Backwater-with-overtopping plot window. modBridgeValleyBackwaterOTPlot.PlotTheData draws the
+''' plot; this form decides when.
+''' </summary>
+Public Class frmBridgeValleyBackwaterOTPlot
+    Public ResizingForm As Boolean
+
+
+  'Event Procedures 
+    Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
+        Me.Hide()
+    End Sub
+    Private Sub frmBridgeValleyBackwaterOTPlot_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        ' Cancelling keeps this instance alive, so a later Show reuses it.
+        e.Cancel = True
+        Me.Hide()
+    End Sub
+    Private Sub btnPlotTheFloodway_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPlotTheFloodway.Click
+        Panel1.Refresh()
+        modBridgeValleyBackwaterOTPlot.PlotTheData()
+    End Sub
+    Private Sub btnPrintThePlot_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrintThePlot.Click
+        ' Set before ShowDialog so the printer form knows which plot to print.
+        frmSelectPrinter1.WhichToPrint = WhatToPrint.BackwaterOTBridgeValleyPlot
+        frmSelectPrinter1.ShowDialog()
+    End Sub
+    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
+        ' Disabled first so each start of the timer gives one redraw.
+        Timer1.Enabled = False
+        modBridgeValleyBackwaterOTPlot.PlotTheData()
+    End Sub
+    Private Sub frmBridgeValleyBackwaterOTPlot_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Dim diff As Single
+        ' Outer minus client height is title bar plus borders, e.g. 600 - 562 = 38. Adding the
+        ' menu height puts the top below frmMain's menu.
+        diff = frmMain.Size.Height - frmMain.ClientSize.Height
+        Me.Top = frmMain.Location.Y + diff + frmMain.MenuStrip1.Size.Height
+        Me.Height = frmMain.Panel1.Height - 10
+
+        diff = frmMain.Size.Width - frmMain.ClientSize.Width
+        Me.Left = frmMain.Location.X + diff
+        Me.Width = frmMain.Panel1.Width - 10
+    End Sub
+    Private Sub frmBridgeValleyBackwaterOTPlot_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
+        ' Skip redraws while the user drags the edge. ResizeEnd draws once.
+        If ResizingForm Then Return
+        ' Clears the old plot before drawing. Doing this after PlotTheData would wipe the new
+        ' plot.
+        Panel1.Refresh()
+        modBridgeValleyBackwaterOTPlot.PlotTheData()
+    End Sub
+    Private Sub frmBridgeValleyBackwaterOTPlot_ResizeBegin(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeBegin
+        'Handles the resizing of the form for the resize event
+        ResizingForm = True
+    End Sub
+    Private Sub frmBridgeValleyBackwaterOTPlot_ResizeEnd(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeEnd
+        'Handles the resizing of the form for the resize event
+        ResizingForm = False
+        Panel1.Refresh()
+        modBridgeValleyBackwaterOTPlot.PlotTheData()
+    End Sub
+
+End Class

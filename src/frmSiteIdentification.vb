@@ -1,0 +1,29 @@
+Public Class frmSiteIdentification
+
+    Public Sub ShowTheForm()
+        Me.Show()
+
+    End Sub
+
+    Private Sub frmSiteIdentification_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        ' Every close is cancelled, whatever its reason, so the form and its entered values
+        ' survive until shown again.
+        e.Cancel = True
+        Me.Hide()
+    End Sub
+
+
+    Public Sub LoadCountiesComboBox()
+        ' Clearing first lets repeated calls reload without duplicate counties.
+        Me.cmboCounty.Items.Clear()
+        For Each CountyDR As DataRow In modZallerelCounties.ZallerelCountiesDT.Rows
+            Me.cmboCounty.Items.Add(CountyDR("ZallerelCounties"))
+        Next
+    End Sub
+
+
+    Private Sub btnPrint_Click(sender As Object, e As EventArgs) Handles btnPrint.Click
+        frmSelectPrinter1.WhichToPrint = WhatToPrint.SiteIdentification
+        frmSelectPrinter1.ShowDialog()
+    End Sub
+End Class

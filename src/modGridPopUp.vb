@@ -1,0 +1,49 @@
+Option Strict On
+Option Explicit On
+
+Module modGridPopUp
+    ' Routine used by the context menu on the Tailwater datagrids
+    'located on frmValleyRatingCurve. The Tailwater Coordinate data grid
+    'and the Tailwater Elevation - Discharge data grid.
+
+    Function GetFirstSelectedRowInGrid(ByVal TheGrid As Windows.Forms.DataGridView) As Integer
+        Dim irow As Integer
+        Dim lngsrows As Integer
+        Dim i As Integer
+
+        'Initialise function to -1 so the caller can tell that no rows are selected
+        lngsrows = -1
+        GetFirstSelectedRowInGrid = lngsrows
+
+        'Find number of selected rows
+        irow = TheGrid.GetCellCount(Windows.Forms.DataGridViewElementStates.Selected)
+
+        'Exit routine if no rows selected
+        If irow < 1 Then Exit Function
+
+        ' SelectedCells is not ordered by row, so every selected cell is scanned for the lowest
+        ' row index. irow counts cells, not rows.
+        lngsrows = TheGrid.SelectedCells(0).RowIndex
+        For i = 1 To irow - 1
+            If TheGrid.SelectedCells(i).RowIndex < lngsrows Then
+                lngsrows = TheGrid.SelectedCells(i).RowIndex
+            End If
+        Next i
+
+        GetFirstSelectedRowInGrid = lngsrows
+    End Function
+
+    Sub CopyTailwaterGridSelectionToClipBoard(ByVal TheGrid As Windows.Forms.DataGridView)
+        ' Get the clipboard content object.
+        If TheGrid.GetCellCount(DataGridViewElementStates.Selected) > 0 Then
+            Try
+                ' The clipboard can be held by another application, and SetDataObject then throws
+                ' ExternalException. That is reported instead of ending the program.
+                Windows.Forms.Clipboard.SetDataObject(TheGrid.GetClipboardContent())
+            Catch ex As System.Runtime.InteropServices.ExternalException
+                MessageBox.Show("The Clipboard could not be accessed. Please try again.")
+            End Try
+        End If
+    End Sub
+
+End Module
