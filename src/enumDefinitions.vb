@@ -56,3 +56,19 @@ Public Enum WhatToPrint
     RoadGradeProfilePlotOTRight = 34
 
 End Enum
+
+''' <summary>
+''' cFloodway.CompOption: Auto=0, Manual=1.
+''' </summary>
+Public Enum FloodwayCompOptionEnum
+    fwAutoComp = 0
+    fwManualComp = 1
+End Enum
+
+''' <summary>
+''' frmInsertRows.CalledFrom: the form whose grid gets the inserted rows.
+''' </summary>
+Public Enum InsertRowsCallingForms
+    DesignQTable = 2
+    RoadGradeProfile = 4
+End Enum

@@ -37,7 +37,6 @@ Partial Class frmBackWater
         '
         'dgBackwaterDesignQs
         '
-        Me.dgBackwaterDesignQs.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells
         Me.dgBackwaterDesignQs.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.dgBackwaterDesignQs.Location = New System.Drawing.Point(6, 41)
         Me.dgBackwaterDesignQs.Margin = New System.Windows.Forms.Padding(4)

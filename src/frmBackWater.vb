@@ -174,7 +174,7 @@ Public Class frmBackWater
 
         'now put the results for each Q into the results columns
 
-        Call ClearCalcsColumns()
+        Call modBackWater.ClearCalcsColumns()
         Dim Col As Integer = 0
         Dim v As String = ""
 
@@ -189,102 +189,102 @@ Public Class frmBackWater
             ' The first argument is the grid row and i is the grid column, so each flood fills one
             ' column and each quantity fills one row; Col - 1 turns the 1-based quantity number
             ' into a 0-based row.
-            Call AddResultCalcfromFileOpen(Col - 1, i, v)
+            Call modBackWater.AddResultCalcfromFileOpen(Col - 1, i, v)
             Col = 2
             ' Q is shown rounded to whole units, and the plot buttons recompute from this shown
             ' text, so a Q of 1250.4 is plotted as 1250.
             v = FormatNumber(mcBackWaterComps.BW_Q(i), 0)
-            Call AddResultCalcfromFileOpen(Col - 1, i, v)
+            Call modBackWater.AddResultCalcfromFileOpen(Col - 1, i, v)
             Col = 3
             v = FormatNumber(mcBackWaterComps.BW_Hbw(i), 2)
-            Call AddResultCalcfromFileOpen(Col - 1, i, v)
+            Call modBackWater.AddResultCalcfromFileOpen(Col - 1, i, v)
             Col = 4
             v = FormatNumber(mcBackWaterComps.BW_FreeBoard(i), 2)
-            Call AddResultCalcfromFileOpen(Col - 1, i, v)
+            Call modBackWater.AddResultCalcfromFileOpen(Col - 1, i, v)
             Col = 5
             v = FormatNumber(mcBackWaterComps.BW_ValleyStage(i), 2)
-            Call AddResultCalcfromFileOpen(Col - 1, i, v)
+            Call modBackWater.AddResultCalcfromFileOpen(Col - 1, i, v)
             Col = 6
             v = FormatNumber(mcBackWaterComps.BW_ValleyDepth(i), 2)
-            Call AddResultCalcfromFileOpen(Col - 1, i, v)
+            Call modBackWater.AddResultCalcfromFileOpen(Col - 1, i, v)
             Col = 7
             v = FormatNumber(mcBackWaterComps.BW_BridgeStage(i), 2)
-            Call AddResultCalcfromFileOpen(Col - 1, i, v)
+            Call modBackWater.AddResultCalcfromFileOpen(Col - 1, i, v)
 
             Col = 8
             v = FormatNumber(mcBackWaterComps.BW_An2(i), 1)
-            Call AddResultCalcfromFileOpen(Col - 1, i, v)
+            Call modBackWater.AddResultCalcfromFileOpen(Col - 1, i, v)
             Col = 9
             v = FormatNumber(mcBackWaterComps.BW_An2Skew(i), 1)
-            Call AddResultCalcfromFileOpen(Col - 1, i, v)
+            Call modBackWater.AddResultCalcfromFileOpen(Col - 1, i, v)
             Col = 10
             v = FormatNumber(mcBackWaterComps.BW_Vn2(i), 2)
-            Call AddResultCalcfromFileOpen(Col - 1, i, v)
+            Call modBackWater.AddResultCalcfromFileOpen(Col - 1, i, v)
             ' From here on each row index is only Col + 1, so inserting or removing a quantity
             ' shifts every row below it and changes what the printout and any reader of this grid
             ' see in each row.
             Col = Col + 1
             v = FormatNumber(mcBackWaterComps.BW_BridgeBElev(i), 2)
-            Call AddResultCalcfromFileOpen(Col - 1, i, v)
+            Call modBackWater.AddResultCalcfromFileOpen(Col - 1, i, v)
 
             Col = Col + 1
             v = FormatNumber(mcBackWaterComps.BW_BridgeBLeftStation(i), 2)
-            Call AddResultCalcfromFileOpen(Col - 1, i, v)
+            Call modBackWater.AddResultCalcfromFileOpen(Col - 1, i, v)
             Col = Col + 1
             v = FormatNumber(mcBackWaterComps.BW_BridgeBRightStation(i), 2)
-            Call AddResultCalcfromFileOpen(Col - 1, i, v)
+            Call modBackWater.AddResultCalcfromFileOpen(Col - 1, i, v)
             Col = Col + 1
             v = FormatNumber(mcBackWaterComps.BW_ValleyBLeftStation(i), 2)
-            Call AddResultCalcfromFileOpen(Col - 1, i, v)
+            Call modBackWater.AddResultCalcfromFileOpen(Col - 1, i, v)
             Col = Col + 1
             v = FormatNumber(mcBackWaterComps.BW_ValleyBRightStation(i), 2)
-            Call AddResultCalcfromFileOpen(Col - 1, i, v)
+            Call modBackWater.AddResultCalcfromFileOpen(Col - 1, i, v)
             Col = Col + 1
             v = FormatNumber(mcBackWaterComps.BW_BWidth(i), 2)
-            Call AddResultCalcfromFileOpen(Col - 1, i, v)
+            Call modBackWater.AddResultCalcfromFileOpen(Col - 1, i, v)
 
             Col = Col + 1
             v = FormatNumber(mcBackWaterComps.BW_Qa(i), 0)
-            Call AddResultCalcfromFileOpen(Col - 1, i, v)
+            Call modBackWater.AddResultCalcfromFileOpen(Col - 1, i, v)
             Col = Col + 1
             v = FormatNumber(mcBackWaterComps.BW_Qb(i), 0)
-            Call AddResultCalcfromFileOpen(Col - 1, i, v)
+            Call modBackWater.AddResultCalcfromFileOpen(Col - 1, i, v)
             Col = Col + 1
             v = FormatNumber(mcBackWaterComps.BW_Qc(i), 0)
-            Call AddResultCalcfromFileOpen(Col - 1, i, v)
+            Call modBackWater.AddResultCalcfromFileOpen(Col - 1, i, v)
             Col = Col + 1
             v = FormatNumber(mcBackWaterComps.BW_Qcheck(i), 0)
-            Call AddResultCalcfromFileOpen(Col - 1, i, v)
+            Call modBackWater.AddResultCalcfromFileOpen(Col - 1, i, v)
             Col = Col + 1
             v = FormatNumber(mcBackWaterComps.BW_M(i), 3)
-            Call AddResultCalcfromFileOpen(Col - 1, i, v) 'ratio of L1/Length of the Contracted Section
+            Call modBackWater.AddResultCalcfromFileOpen(Col - 1, i, v) 'ratio of L1/Length of the Contracted Section
             Col = Col + 1
             v = FormatNumber(mcBackWaterComps.BW_Kb(i), 3)
-            Call AddResultCalcfromFileOpen(Col - 1, i, v)
+            Call modBackWater.AddResultCalcfromFileOpen(Col - 1, i, v)
             Col = Col + 1
             v = FormatNumber(mcBackWaterComps.BW_Eccen(i), 3)
-            Call AddResultCalcfromFileOpen(Col - 1, i, v)
+            Call modBackWater.AddResultCalcfromFileOpen(Col - 1, i, v)
             Col = Col + 1
             v = FormatNumber(mcBackWaterComps.BW_Ke(i), 3)
-            Call AddResultCalcfromFileOpen(Col - 1, i, v)
+            Call modBackWater.AddResultCalcfromFileOpen(Col - 1, i, v)
             Col = Col + 1
             v = FormatNumber(mcBackWaterComps.BW_APiers(i), 1)
-            Call AddResultCalcfromFileOpen(Col - 1, i, v)
+            Call modBackWater.AddResultCalcfromFileOpen(Col - 1, i, v)
             Col = Col + 1
             v = FormatNumber(mcBackWaterComps.BW_J(i), 3)
-            Call AddResultCalcfromFileOpen(Col - 1, i, v)
+            Call modBackWater.AddResultCalcfromFileOpen(Col - 1, i, v)
             Col = Col + 1
             v = FormatNumber(mcBackWaterComps.BW_Kp(i), 3)
-            Call AddResultCalcfromFileOpen(Col - 1, i, v)
+            Call modBackWater.AddResultCalcfromFileOpen(Col - 1, i, v)
             Col = Col + 1
             v = FormatNumber(mcBackWaterComps.BW_SkewDegree(i), 1)
-            Call AddResultCalcfromFileOpen(Col - 1, i, v)
+            Call modBackWater.AddResultCalcfromFileOpen(Col - 1, i, v)
             Col = Col + 1
             v = FormatNumber(mcBackWaterComps.BW_Ks(i), 3)
-            Call AddResultCalcfromFileOpen(Col - 1, i, v)
+            Call modBackWater.AddResultCalcfromFileOpen(Col - 1, i, v)
             Col = Col + 1
             v = FormatNumber(mcBackWaterComps.BW_KTotal(i), 3)
-            Call AddResultCalcfromFileOpen(Col - 1, i, v)
+            Call modBackWater.AddResultCalcfromFileOpen(Col - 1, i, v)
 
         Next
         ' Needed so a successful run does not fall through into the error message at L0.
@@ -297,11 +297,11 @@ L0:
     End Sub
 
     ''' <summary>
-    ''' Fills 1-based arrays of Q values and return periods from the rows marked Use; on any
+    ''' Fills 1-based arrays of Q values and return periods from the rows marked Use of DesignQsDT (the backwater design Q table when none is given); on any
     ''' rejected row it stops at that row, sets bIsError to True and sErrMsg to a message.
     ''' </summary>
     Public Sub GetQRPValues(ByRef dQValues() As Double, ByRef sRPs() As String, _
-                            ByRef bIsError As Boolean, ByRef sErrMsg As String)
+                            ByRef bIsError As Boolean, ByRef sErrMsg As String, Optional ByVal DesignQsDT As DataTable = Nothing)
         'routine to gather the Q and return period values used for the bridge no overtopping backwater results
         'bIsError is False if the table or user input passes validity checks - True if any mistakes are made by the user
 
@@ -346,7 +346,7 @@ L0:
 
         i = 0
 
-        For Each dr In BackwaterDesignQsDT.Rows
+        For Each dr In If(DesignQsDT, modBackWater.BackwaterDesignQsDT).Rows
 
             ' Counts every row, used or not, so the row number in the messages matches the row the
             ' user sees in the table.
@@ -433,7 +433,7 @@ Label_Skip:
         frmBridgeBackwaterPlot1.Panel1.Refresh()
         frmBridgeBackwaterPlot1.Hide()
         'See if the Main Results grid is filled
-        If BackwaterCalcsDT.Columns.Count < 2 Then Exit Sub
+        If modBackWater.BackwaterCalcsDT.Columns.Count < 2 Then Exit Sub
         'see if a cell in a Main Results Column has been clicked
         If dgBackWaterCols.SelectedCells.Count < 1 Then Exit Sub
         For cell = 0 To dgBackWaterCols.SelectedCells.Count - 1
@@ -645,7 +645,7 @@ Label_Skip:
         frmValleyBackwaterPlot1.Panel1.Refresh()
 
         'See if the Main Results grid is filled
-        If BackwaterCalcsDT.Columns.Count < 2 Then Exit Sub
+        If modBackWater.BackwaterCalcsDT.Columns.Count < 2 Then Exit Sub
 
         'see if a cell in a Main Results Column has been clicked
         If dgBackWaterCols.SelectedCells.Count < 1 Then Exit Sub
@@ -811,7 +811,7 @@ Label_Skip:
         frmBridgeValleyBackwaterPlot1.Panel1.Refresh()
         frmBridgeValleyBackwaterPlot1.Hide()
         'See if the Main Results grid is filled
-        If BackwaterCalcsDT.Columns.Count < 2 Then Exit Sub
+        If modBackWater.BackwaterCalcsDT.Columns.Count < 2 Then Exit Sub
         'see if a cell in a Main Results Column has been clicked
         If dgBackWaterCols.SelectedCells.Count < 1 Then Exit Sub
         For cell = 0 To dgBackWaterCols.SelectedCells.Count - 1

@@ -57,7 +57,6 @@ Partial Class frmBackwaterOT
         '
         'dgDesignQs
         '
-        Me.dgDesignQs.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells
         Me.dgDesignQs.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.dgDesignQs.Location = New System.Drawing.Point(6, 41)
         Me.dgDesignQs.Margin = New System.Windows.Forms.Padding(4)

@@ -231,7 +231,7 @@ Public Class frmBackwaterOT
 
 
         'Do the backwater computations for roadway overtopping
-        ClearCalcsColumns()
+        modBackwaterOT.ClearCalcsColumns()
 
         'Call ComputeBWOT - uses the I-BDS algorithm for computation of overtopping
         'Call ComputeBWOT2 - uses the I-BDS depth discharge method for computation of overtopping
@@ -252,34 +252,34 @@ Public Class frmBackwaterOT
         For j = 1 To mnDesignQs
             iCol = 1
             sVal = mcBackwaterOT.Backwater.BW_RP(j)
-            AddResultCalcfromFileOpen(iCol - 1, j, sVal)
+            modBackwaterOT.AddResultCalcfromFileOpen(iCol - 1, j, sVal)
             iCol += 1
 
             ' Q is written rounded to whole units, and the plot buttons read this text back as
             ' their Q. A design Q entered as 1234.6 shows as 1235 (with the locale's digit
             ' grouping), so a plot recomputes with 1235, not 1234.6.
             sVal = FormatNumber(mcBackwaterOT.Backwater.BW_Q(j), 0)
-            AddResultCalcfromFileOpen(iCol - 1, j, sVal)
+            modBackwaterOT.AddResultCalcfromFileOpen(iCol - 1, j, sVal)
             iCol += 1
 
             sVal = FormatNumber(mcBackwaterOT.BWOT_QBridge(j), 0)
-            AddResultCalcfromFileOpen(iCol - 1, j, sVal)
+            modBackwaterOT.AddResultCalcfromFileOpen(iCol - 1, j, sVal)
             iCol += 1
 
             sVal = FormatNumber(mcBackwaterOT.BWOT_QOT(j), 0)
-            AddResultCalcfromFileOpen(iCol - 1, j, sVal)
+            modBackwaterOT.AddResultCalcfromFileOpen(iCol - 1, j, sVal)
             iCol += 1
 
             sVal = FormatNumber(mcBackwaterOT.BWOT_OTElev(j), 2)
-            AddResultCalcfromFileOpen(iCol - 1, j, sVal)
+            modBackwaterOT.AddResultCalcfromFileOpen(iCol - 1, j, sVal)
             iCol += 1
 
             sVal = FormatNumber(mcBackwaterOT.Backwater.BWOT_Hbw(j), 2)
-            AddResultCalcfromFileOpen(iCol - 1, j, sVal)
+            modBackwaterOT.AddResultCalcfromFileOpen(iCol - 1, j, sVal)
             iCol += 1
 
             sVal = FormatNumber(mcBackwaterOT.Backwater.BW_FreeBoard(j), 2)
-            AddResultCalcfromFileOpen(iCol - 1, j, sVal)
+            modBackwaterOT.AddResultCalcfromFileOpen(iCol - 1, j, sVal)
             iCol += 1
 
             ' Rows 7 and 8 get "N/A" when the left profile has no data. The rows are still written
@@ -289,7 +289,7 @@ Public Class frmBackwaterOT
             Else
                 sVal = "N/A"
             End If
-            AddResultCalcfromFileOpen(iCol - 1, j, sVal)
+            modBackwaterOT.AddResultCalcfromFileOpen(iCol - 1, j, sVal)
 
             iCol += 1
             If mcBackwaterOT.RoadGradeL.ThereIsData Then
@@ -297,7 +297,7 @@ Public Class frmBackwaterOT
             Else
                 sVal = "N/A"
             End If
-            AddResultCalcfromFileOpen(iCol - 1, j, sVal)
+            modBackwaterOT.AddResultCalcfromFileOpen(iCol - 1, j, sVal)
 
             iCol += 1
             ' Rows 9 and 10 get "N/A" when the right profile has no data, keeping the remaining
@@ -307,7 +307,7 @@ Public Class frmBackwaterOT
             Else
                 sVal = "N/A"
             End If
-            AddResultCalcfromFileOpen(iCol - 1, j, sVal)
+            modBackwaterOT.AddResultCalcfromFileOpen(iCol - 1, j, sVal)
 
             iCol += 1
             If mcBackwaterOT.RoadGradeR.ThereIsData Then
@@ -315,115 +315,115 @@ Public Class frmBackwaterOT
             Else
                 sVal = "N/A"
             End If
-            AddResultCalcfromFileOpen(iCol - 1, j, sVal)
+            modBackwaterOT.AddResultCalcfromFileOpen(iCol - 1, j, sVal)
 
             iCol += 1
             sVal = FormatNumber(mcBackwaterOT.Backwater.BW_ValleyStage(j), 2)
-            AddResultCalcfromFileOpen(iCol - 1, j, sVal)
+            modBackwaterOT.AddResultCalcfromFileOpen(iCol - 1, j, sVal)
             iCol += 1
 
             sVal = FormatNumber(mcBackwaterOT.Backwater.BW_ValleyDepth(j), 2)
-            AddResultCalcfromFileOpen(iCol - 1, j, sVal)
+            modBackwaterOT.AddResultCalcfromFileOpen(iCol - 1, j, sVal)
             iCol += 1
 
             sVal = FormatNumber(mcBackwaterOT.Backwater.BW_BridgeStage(j), 2)
-            AddResultCalcfromFileOpen(iCol - 1, j, sVal)
+            modBackwaterOT.AddResultCalcfromFileOpen(iCol - 1, j, sVal)
             iCol += 1
 
             sVal = FormatNumber(mcBackwaterOT.Backwater.BW_An2(j), 1)
-            AddResultCalcfromFileOpen(iCol - 1, j, sVal)
+            modBackwaterOT.AddResultCalcfromFileOpen(iCol - 1, j, sVal)
             iCol += 1
 
             sVal = FormatNumber(mcBackwaterOT.Backwater.BW_An2Skew(j), 1)
-            AddResultCalcfromFileOpen(iCol - 1, j, sVal)
+            modBackwaterOT.AddResultCalcfromFileOpen(iCol - 1, j, sVal)
             iCol += 1
 
             sVal = FormatNumber(mcBackwaterOT.Backwater.BWOT_Vn2(j), 2)
-            AddResultCalcfromFileOpen(iCol - 1, j, sVal)
+            modBackwaterOT.AddResultCalcfromFileOpen(iCol - 1, j, sVal)
             iCol += 1
 
             sVal = FormatNumber(mcBackwaterOT.Backwater.BW_BridgeBElev(j), 2)
-            AddResultCalcfromFileOpen(iCol - 1, j, sVal)
+            modBackwaterOT.AddResultCalcfromFileOpen(iCol - 1, j, sVal)
             iCol += 1
 
             sVal = FormatNumber(mcBackwaterOT.Backwater.BW_BridgeBLeftStation(j), 2)
-            AddResultCalcfromFileOpen(iCol - 1, j, sVal)
+            modBackwaterOT.AddResultCalcfromFileOpen(iCol - 1, j, sVal)
             iCol += 1
 
             sVal = FormatNumber(mcBackwaterOT.Backwater.BW_BridgeBRightStation(j), 2)
-            AddResultCalcfromFileOpen(iCol - 1, j, sVal)
+            modBackwaterOT.AddResultCalcfromFileOpen(iCol - 1, j, sVal)
             iCol += 1
 
             sVal = FormatNumber(mcBackwaterOT.Backwater.BW_ValleyBLeftStation(j), 2)
-            AddResultCalcfromFileOpen(iCol - 1, j, sVal)
+            modBackwaterOT.AddResultCalcfromFileOpen(iCol - 1, j, sVal)
             iCol += 1
 
             sVal = FormatNumber(mcBackwaterOT.Backwater.BW_ValleyBRightStation(j), 2)
-            AddResultCalcfromFileOpen(iCol - 1, j, sVal)
+            modBackwaterOT.AddResultCalcfromFileOpen(iCol - 1, j, sVal)
             iCol += 1
 
             sVal = FormatNumber(mcBackwaterOT.Backwater.BW_BWidth(j), 2)
-            AddResultCalcfromFileOpen(iCol - 1, j, sVal)
+            modBackwaterOT.AddResultCalcfromFileOpen(iCol - 1, j, sVal)
             iCol += 1
 
 
             sVal = FormatNumber(mcBackwaterOT.Backwater.BW_Qa(j), 0)
-            AddResultCalcfromFileOpen(iCol - 1, j, sVal)
+            modBackwaterOT.AddResultCalcfromFileOpen(iCol - 1, j, sVal)
             iCol += 1
 
 
             sVal = FormatNumber(mcBackwaterOT.Backwater.BW_Qb(j), 0)
-            AddResultCalcfromFileOpen(iCol - 1, j, sVal)
+            modBackwaterOT.AddResultCalcfromFileOpen(iCol - 1, j, sVal)
             iCol += 1
 
             sVal = FormatNumber(mcBackwaterOT.Backwater.BW_Qc(j), 0)
-            AddResultCalcfromFileOpen(iCol - 1, j, sVal)
+            modBackwaterOT.AddResultCalcfromFileOpen(iCol - 1, j, sVal)
             iCol += 1
 
             sVal = FormatNumber(mcBackwaterOT.Backwater.BW_Qcheck(j), 0)
-            AddResultCalcfromFileOpen(iCol - 1, j, sVal)
+            modBackwaterOT.AddResultCalcfromFileOpen(iCol - 1, j, sVal)
             iCol += 1
 
             sVal = FormatNumber(mcBackwaterOT.Backwater.BWOT_M(j), 3)
-            AddResultCalcfromFileOpen(iCol - 1, j, sVal)
+            modBackwaterOT.AddResultCalcfromFileOpen(iCol - 1, j, sVal)
             iCol += 1
 
             sVal = FormatNumber(mcBackwaterOT.Backwater.BWOT_Kb(j), 3)
-            AddResultCalcfromFileOpen(iCol - 1, j, sVal)
+            modBackwaterOT.AddResultCalcfromFileOpen(iCol - 1, j, sVal)
             iCol += 1
 
             sVal = FormatNumber(mcBackwaterOT.Backwater.BW_Eccen(j), 3)
-            AddResultCalcfromFileOpen(iCol - 1, j, sVal)
+            modBackwaterOT.AddResultCalcfromFileOpen(iCol - 1, j, sVal)
             iCol += 1
 
             sVal = FormatNumber(mcBackwaterOT.Backwater.BW_Ke(j), 3)
-            AddResultCalcfromFileOpen(iCol - 1, j, sVal)
+            modBackwaterOT.AddResultCalcfromFileOpen(iCol - 1, j, sVal)
             iCol += 1
 
             sVal = FormatNumber(mcBackwaterOT.Backwater.BW_APiers(j), 1)
-            AddResultCalcfromFileOpen(iCol - 1, j, sVal)
+            modBackwaterOT.AddResultCalcfromFileOpen(iCol - 1, j, sVal)
             iCol += 1
 
             sVal = FormatNumber(mcBackwaterOT.Backwater.BW_J(j), 3)
-            AddResultCalcfromFileOpen(iCol - 1, j, sVal)
+            modBackwaterOT.AddResultCalcfromFileOpen(iCol - 1, j, sVal)
             iCol += 1
 
             sVal = FormatNumber(mcBackwaterOT.Backwater.BW_Kp(j), 3)
-            AddResultCalcfromFileOpen(iCol - 1, j, sVal)
+            modBackwaterOT.AddResultCalcfromFileOpen(iCol - 1, j, sVal)
             iCol += 1
 
 
             sVal = FormatNumber(mcBackwaterOT.Backwater.BW_SkewDegree(j), 1)
-            AddResultCalcfromFileOpen(iCol - 1, j, sVal)
+            modBackwaterOT.AddResultCalcfromFileOpen(iCol - 1, j, sVal)
             iCol += 1
 
             sVal = FormatNumber(mcBackwaterOT.Backwater.BW_Ks(j), 3)
-            AddResultCalcfromFileOpen(iCol - 1, j, sVal)
+            modBackwaterOT.AddResultCalcfromFileOpen(iCol - 1, j, sVal)
             iCol += 1
 
 
             sVal = FormatNumber(mcBackwaterOT.Backwater.BWOT_KTotal(j), 3)
-            AddResultCalcfromFileOpen(iCol - 1, j, sVal)
+            modBackwaterOT.AddResultCalcfromFileOpen(iCol - 1, j, sVal)
 
         Next j
 
@@ -463,7 +463,7 @@ Public Class frmBackwaterOT
         'Save the dgDesignQ values
         ReDim msDataGridData(1)
         i = 0
-        For Each row As DataRow In BackwaterDesignQsDT.Rows
+        For Each row As DataRow In modBackwaterOT.BackwaterDesignQsDT.Rows
             ' iRow counts every row, used or not, so the row number in a message matches the grid
             ' row counted from 1.
             iRow += 1
@@ -520,7 +520,7 @@ Public Class frmBackwaterOT
         sRP = ""
         sQ = ""
         ' Fewer than 2 columns means no design Q results have been written yet.
-        If BackwaterCalcsDT.Columns.Count < 2 Then Exit Sub
+        If modBackwaterOT.BackwaterCalcsDT.Columns.Count < 2 Then Exit Sub
         If dgBackWaterOT.SelectedCells.Count < 1 Then Exit Sub
         Dim j As Integer = 0
         ' The first cell in SelectedCells outside column 0 decides the column. With cells in
@@ -1168,7 +1168,7 @@ Public Class frmBackwaterOT
         Dim nCol As Integer = -1
         ' With a cell selected, the road grade profile is checked before the column, so a bad
         ' profile is reported before a selection in column 0 is.
-        If BackwaterCalcsDT.Columns.Count < 2 Then Exit Sub
+        If modBackwaterOT.BackwaterCalcsDT.Columns.Count < 2 Then Exit Sub
         If dgBackWaterOT.SelectedCells.Count < 1 Then Exit Sub
 
         'Need to know the column (it tell which RP Q)
@@ -1267,7 +1267,7 @@ Public Class frmBackwaterOT
         frmRoadGradeProfileOTPlot2.Hide()
 
         Dim nCol As Integer = -1
-        If BackwaterCalcsDT.Columns.Count < 2 Then Exit Sub
+        If modBackwaterOT.BackwaterCalcsDT.Columns.Count < 2 Then Exit Sub
         If dgBackWaterOT.SelectedCells.Count < 1 Then Exit Sub
 
         'Need to know the column (it tell which RP Q)

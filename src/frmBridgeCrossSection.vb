@@ -71,7 +71,7 @@ Public Class frmBridgeCrossSection
         PlotPiers = False 'indicates that no piers will be plotted on the bridge cross-section
         ' PlotTheBridgeCrossSection reads module-level state, so xdata, PlotPiers and PicBox must
         ' all be set before it is called.
-        PicBox = Panel1
+        modPlotBridgeCrossSection.PicBox = Panel1
         PlotTheBridgeCrossSection()
         HasPlot = True
 
@@ -107,7 +107,7 @@ Public Class frmBridgeCrossSection
         xdata.ProcessRawData()
         modPlotBridgeCrossSection.xdata = xdata
         PlotPiers = False 'indicates that no piers will be plotted on the bridge cross-section
-        PicBox = Panel1
+        modPlotBridgeCrossSection.PicBox = Panel1
         PlotTheBridgeCrossSection()
 
         ' The print dialog opens only after the check has passed and the plot has been drawn on
@@ -165,7 +165,7 @@ Public Class frmBridgeCrossSection
         End If
         Dim InsertRow As Integer = 0
         InsertRow = RowIndex
-        PasteClipBoardIntoDataTable(InsertRow)
+        modBridgeCrossSection.PasteClipBoardIntoDataTable(InsertRow)
     End Sub
 
     Private Sub GridPopUpContextMenuStrip_ItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
@@ -222,6 +222,6 @@ Public Class frmBridgeCrossSection
     ''' at row 0.
     ''' </summary>
     Public Sub InsertBlankRows(ByVal NumRows As Integer)
-        InsertEmptyRowsIntoDataTable(InsertRowsStartRow, NumRows)
+        modBridgeCrossSection.InsertEmptyRowsIntoDataTable(InsertRowsStartRow, NumRows)
     End Sub
 End Class

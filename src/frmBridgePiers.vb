@@ -801,10 +801,10 @@ ERRORHANDLER:
         'PIERS WERE PLOTTED TOO.  PLOT THEM HERE
 
         'ASSIGN SHARED VARIABLES FOR PLOTTING
-        xdata = PlotcBridgeXSec
+        modPlotBridgeCrossSection.xdata = PlotcBridgeXSec
         PlotPiers = True
-        cPiers = Piers
-        PicBox = Panel1
+        modPlotBridgeCrossSection.cPiers = Piers
+        modPlotBridgeCrossSection.PicBox = Panel1
 
         '5.) Plot the outputs
         PlotTheBridgeCrossSection()
@@ -883,10 +883,10 @@ ERRORHANDLER:
         '4.) Process the input variables to raw data, and use the stream objects as needed.
         BridgeXSec.ProcessRawData()
         'PLOT THE CROSS SECTION ON THE PANEL
-        xdata = BridgeXSec
+        modPlotBridgeCrossSection.xdata = BridgeXSec
         PlotPiers = True
-        cPiers = Piers
-        PicBox = Panel1
+        modPlotBridgeCrossSection.cPiers = Piers
+        modPlotBridgeCrossSection.PicBox = Panel1
         PlotTheBridgeCrossSection()
         frmSelectPrinter1.WhichToPrint = WhatToPrint.BridgeCrossSectionWithPiersPlot
         frmSelectPrinter1.ShowDialog()

@@ -155,13 +155,13 @@ Public Class frmBridgeRiverValley
         modBridgeValleyRelationshipPlot.BridgeRiverValley = BridgeRiverValley
 
         'Plot the data
-        PlotWSLine = False
+        modBridgeValleyRelationshipPlot.PlotWSLine = False
         ' These module-level plot settings are reset on every call, so a plot never carries a
         ' water-surface line, design Q or printer target from an earlier run.
         WSValleyElev = 0.0#
         DesignQ = ""
         ReturnPeriod = ""
-        ToPrinter = False
+        modBridgeValleyRelationshipPlot.ToPrinter = False
         modBridgeValleyRelationshipPlot.PicBox = frmBridgeValleyRelationshipPlot1.Panel1
         FirstPlotCall = True
         ShowAForm(frmBridgeValleyRelationshipPlot1)

@@ -63,7 +63,6 @@ Partial Class frmDesignQTable
         '
         Me.dgDesignQTable.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
             Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.dgDesignQTable.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells
         Me.dgDesignQTable.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.dgDesignQTable.Location = New System.Drawing.Point(12, 12)
         Me.dgDesignQTable.Name = "dgDesignQTable"

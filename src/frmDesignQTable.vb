@@ -36,7 +36,7 @@ Public Class frmDesignQTable
         Dim DataTableRow As Integer = 0
         DataTableRow = StartRow
 
-        PasteClipBoardIntoDataTable(DataTableRow)
+        modDesignQTable.PasteClipBoardIntoDataTable(DataTableRow)
 
     End Sub
     Public Sub TryInsertBlankRows()
@@ -59,7 +59,7 @@ Public Class frmDesignQTable
     End Sub
     Public Sub InsertBlankRows(ByVal NumRows As Integer)
 
-        InsertEmptyRowsIntoDataTable(InsertRowsStartRow, NumRows)
+        modDesignQTable.InsertEmptyRowsIntoDataTable(InsertRowsStartRow, NumRows)
 
     End Sub
     Private Sub GridPopUpContextMenuStrip_ItemClicked(ByVal sender As Object, ByVal e As ToolStripItemClickedEventArgs)

@@ -203,7 +203,6 @@ Partial Class frmOverFlowProfile
         '
         Me.dgRoadGradeProfile.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
             Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.dgRoadGradeProfile.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells
         Me.dgRoadGradeProfile.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.dgRoadGradeProfile.Location = New System.Drawing.Point(12, 82)
         Me.dgRoadGradeProfile.Margin = New System.Windows.Forms.Padding(4)
@@ -364,7 +363,6 @@ Partial Class frmOverFlowProfile
         '
         Me.dgRoadGradeProfileR.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
             Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.dgRoadGradeProfileR.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells
         Me.dgRoadGradeProfileR.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.dgRoadGradeProfileR.Location = New System.Drawing.Point(12, 82)
         Me.dgRoadGradeProfileR.Margin = New System.Windows.Forms.Padding(4)

@@ -93,8 +93,8 @@ Public Class frmOverFlowProfile
         ' take turns using them.
         mRoadGradeProfile = SavedLeftRoadGradePlot
         mbPlotProfileOnly = True
-        PicBox = Panel1
-        PlotTheData()
+        modPlotOverbankRoadGradeProfile.PicBox = Panel1
+        modPlotOverbankRoadGradeProfile.PlotTheData()
 
     End Sub
 
@@ -149,8 +149,8 @@ Public Class frmOverFlowProfile
 
         mRoadGradeProfile = SavedRightRoadGradePlot
         mbPlotProfileOnly = True
-        PicBox = Panel2
-        PlotTheData()
+        modPlotOverbankRoadGradeProfile.PicBox = Panel2
+        modPlotOverbankRoadGradeProfile.PlotTheData()
 
     End Sub
 
@@ -225,9 +225,9 @@ Public Class frmOverFlowProfile
         ' We'll plot the profile and then print it
         modPlotOverbankRoadGradeProfile.mRoadGradeProfile = mRoadGradeProfile
         mbPlotProfileOnly = True
-        PicBox = Panel1
+        modPlotOverbankRoadGradeProfile.PicBox = Panel1
 
-        PlotTheData()
+        modPlotOverbankRoadGradeProfile.PlotTheData()
 
         ' mLOB is in place before the printer dialog opens, marking this as the left overbank
         ' plot.
@@ -271,9 +271,9 @@ Public Class frmOverFlowProfile
         ' We'll plot the profile and then print it
         modPlotOverbankRoadGradeProfile.mRoadGradeProfile = mRoadGradeProfile
         mbPlotProfileOnly = True
-        PicBox = Panel2
+        modPlotOverbankRoadGradeProfile.PicBox = Panel2
 
-        PlotTheData()
+        modPlotOverbankRoadGradeProfile.PlotTheData()
 
         mLOB = False
 
@@ -413,7 +413,7 @@ Public Class frmOverFlowProfile
         InsertRowsStartRow = SelectedRow
 
         Dim InsertRows As New frmInsertRows
-        InsertRows.CalledFrom = WhereCalled.RoadGradeProfile
+        InsertRows.CalledFrom = InsertRowsCallingForms.RoadGradeProfile
         InsertRows.ShowDialog()
 
 

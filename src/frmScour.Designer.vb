@@ -63,7 +63,6 @@ Partial Class frmScour
         '
         'dgDesignQs
         '
-        Me.dgDesignQs.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells
         Me.dgDesignQs.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.dgDesignQs.Location = New System.Drawing.Point(13, 39)
         Me.dgDesignQs.Margin = New System.Windows.Forms.Padding(4)

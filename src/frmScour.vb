@@ -21,20 +21,20 @@ Public Class frmScour
         ' cleared results.
         frmScourPlot1.Hide()
         'Clear out our various datatables and gridviews
-        ScourGeneralInfoDT.Rows.Clear()
+        modScour.ScourGeneralInfoDT.Rows.Clear()
         ' The general-info row is added before any check, so an early exit still leaves one row.
         ' Its fields are filled further down as each input is read.
-        Dim dr As DataRow = ScourGeneralInfoDT.NewRow()
-        ScourGeneralInfoDT.Rows.Add(dr)
+        Dim dr As DataRow = modScour.ScourGeneralInfoDT.NewRow()
+        modScour.ScourGeneralInfoDT.Rows.Add(dr)
         ' The result tables are rebuilt and rebound on every click, so an earlier run's results
         ' are gone even if a later check stops this run.
-        CreateScourSummaryResultsDataTable()
-        LinkScourSummaryResultsTableToForm()
-        CreateScourDetailsDataTable()
-        LinkScourDetailsTableToForm()
+        modScour.CreateScourSummaryResultsDataTable()
+        modScour.LinkScourSummaryResultsTableToForm()
+        modScour.CreateScourDetailsDataTable()
+        modScour.LinkScourDetailsTableToForm()
         'Create DT for Pier Coefficients
-        CreateDataTableForPierCoefficients()
-        LinkPierCoefficientsTableToForm()
+        modScour.CreateDataTableForPierCoefficients()
+        modScour.LinkPierCoefficientsTableToForm()
 
         'WE ALSO DO HOUSEKEEPING HERE ON THE D50 VALUE INITIALLY SHOWN BY THE FORM...
         If ClearWaterD50Error() = True Then Exit Sub
@@ -267,7 +267,7 @@ Public Class frmScour
         Else
             sScourType = "Clear-Water"
         End If
-        AddSummaryResultsfromFileOpen(iRow - 1, i, sScourType)
+        modScour.AddSummaryResultsfromFileOpen(iRow - 1, i, sScourType)
 
         iRow += 1
         iRow += 1
@@ -280,20 +280,20 @@ Public Class frmScour
         If cScour1.NumPiers(1) > 0 Then
             iRow += 1
             sScourType = "Pier Scour"
-            AddSummaryResultsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddSummaryResultsfromFileOpen(iRow - 1, i, sScourType)
 
             ' The labels are laid out from the pier count of the first design Q.
             For j = 1 To cScour1.NumPiers(1)
 
                 iRow += 1
                 sScourType = "Pier-" & j & " Station:" & FormatNumber(cScour1.Piers_Station(j), 2)
-                AddSummaryResultsfromFileOpen(iRow - 1, i, sScourType)
+                modScour.AddSummaryResultsfromFileOpen(iRow - 1, i, sScourType)
                 iRow += 1
                 sScourType = "Laursen"
-                AddSummaryResultsfromFileOpen(iRow - 1, i, sScourType)
+                modScour.AddSummaryResultsfromFileOpen(iRow - 1, i, sScourType)
                 iRow += 1
                 sScourType = "CSU"
-                AddSummaryResultsfromFileOpen(iRow - 1, i, sScourType)
+                modScour.AddSummaryResultsfromFileOpen(iRow - 1, i, sScourType)
             Next j
         End If
 
@@ -305,12 +305,12 @@ Public Class frmScour
 
             'Frequency (FW) name always needed
             sScourType = cScour1.FW_RP(i)
-            AddSummaryResultsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddSummaryResultsfromFileOpen(iRow - 1, i, sScourType)
 
             'Flowrate
             iRow += 1
             sScourType = FormatNumber(cScour1.FW_Q(i), 0)
-            AddSummaryResultsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddSummaryResultsfromFileOpen(iRow - 1, i, sScourType)
 
             'Contraction Scour
             iRow += 1
@@ -320,13 +320,13 @@ Public Class frmScour
             Else
                 sScourType = FormatNumber(cScour1.ClearWaterYs(i), 1)
             End If
-            AddSummaryResultsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddSummaryResultsfromFileOpen(iRow - 1, i, sScourType)
 
             'Froehlich. Left Abutment
             iRow += 1
             iRow += 1
             sScourType = FormatNumber(cScour1.ys_Froehlich_LA(i), 1)
-            AddSummaryResultsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddSummaryResultsfromFileOpen(iRow - 1, i, sScourType)
             'HIRE. Left Abutment
             iRow += 1
             'This If ... Else block helps with the interpretation of whether or not the Left Abutment
@@ -337,13 +337,13 @@ Public Class frmScour
             Else
                 sScourType = FormatNumber(cScour1.HIRE_LA_ys(i), 1)
             End If
-            AddSummaryResultsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddSummaryResultsfromFileOpen(iRow - 1, i, sScourType)
 
             'Froehlich. Right Abutment
             iRow += 1
             iRow += 1
             sScourType = FormatNumber(cScour1.ys_Froehlich_RA(i), 1)
-            AddSummaryResultsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddSummaryResultsfromFileOpen(iRow - 1, i, sScourType)
             'HIRE. Right Abutment
             iRow += 1
             'This If ... Else block helps with the interpretation of whether or not the Right Abutment
@@ -354,7 +354,7 @@ Public Class frmScour
             Else
                 sScourType = FormatNumber(cScour1.HIRE_RA_ys(i), 1)
             End If
-            AddSummaryResultsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddSummaryResultsfromFileOpen(iRow - 1, i, sScourType)
 
             ' The extra step skips the "Pier Scour" heading row. Each pier then skips its name
             ' row, so Laursen lands in the pier's second row and CSU in its third, matching the
@@ -367,11 +367,11 @@ Public Class frmScour
                     'Row of the pier name is skipped
                     iRow += 1
                     sScourType = FormatNumber(cScour1.LaursenPierScour(i, j), 1)
-                    AddSummaryResultsfromFileOpen(iRow - 1, i, sScourType)
+                    modScour.AddSummaryResultsfromFileOpen(iRow - 1, i, sScourType)
 
                     iRow += 1
                     sScourType = FormatNumber(cScour1.CSU_PierScour(i, j), 1)
-                    AddSummaryResultsfromFileOpen(iRow - 1, i, sScourType)
+                    modScour.AddSummaryResultsfromFileOpen(iRow - 1, i, sScourType)
 
                 Next j
             End If
@@ -385,92 +385,92 @@ Public Class frmScour
 
             'Frequency (FW) name always needed
             sScourType = cScour1.FW_RP(i)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             'Discharge rate
             iRow += 1
             sScourType = FormatNumber(cScour1.FW_Q(i), 0)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = FormatNumber(cScour1.Bridge_Q(i), 0)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = FormatNumber(cScour1.FW_ValleyStage(i), 2)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = FormatNumber(cScour1.FW_ValleyDepth(i), 2)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = FormatNumber(cScour1.BridgeStage(i), 2)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = FormatNumber(cScour1.FW_QL(i), 0)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = FormatNumber(cScour1.FW_QCH(i), 0)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = FormatNumber(cScour1.FW_QR(i), 0)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = FormatNumber(cScour1.FW_Qcheck(i), 0)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = FormatNumber(cScour1.W1(i), 2)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = FormatNumber(cScour1.MainChannel_WettedArea(i), 2)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = FormatNumber(cScour1.MainChannel_Average_y(i), 2)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = FormatNumber(cScour1.MainChannel_Average_V(i), 2)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = FormatNumber(cScour1.MainChannel_Vc(i), 2)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = cScour1.LiveBedOrClearWaterByCalc(i)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = FormatNumber(cScour1.W2Elev(i), 2)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = FormatNumber(cScour1.W2Left(i), 2)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = FormatNumber(cScour1.W2Right(i), 2)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = FormatNumber(cScour1.BWidth(i), 2)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = FormatNumber(cScour1.LeftValleyBStation(i), 2)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = FormatNumber(cScour1.RightValleyBStation(i), 2)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             If cScour1.LiveBed Then
@@ -478,160 +478,160 @@ Public Class frmScour
             Else
                 sScourType = FormatNumber(cScour1.ClearWaterY2(i), 2)
             End If
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = FormatNumber(cScour1.An2Skew(i), 1)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
 
             iRow += 1
             sScourType = FormatNumber(cScour1.CSU_V1(i), 2)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
 
             iRow += 1
             sScourType = FormatNumber(cScour1.Qa(i), 0)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = FormatNumber(cScour1.Qb(i), 0)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
 
             iRow += 1
             sScourType = FormatNumber(cScour1.Qc(i), 0)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = FormatNumber(cScour1.QCheckAbut(i), 0)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
 
             iRow += 1
             sScourType = FormatNumber(cScour1.WAa(i), 2)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = FormatNumber(cScour1.WAc(i), 2)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
 
             iRow += 1
             sScourType = FormatNumber(cScour1.TWa(i), 2)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = FormatNumber(cScour1.TWc(i), 2)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
 
             iRow += 1
             sScourType = FormatNumber(cScour1.Qe_LA(i), 0)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = FormatNumber(cScour1.Qe_RA(i), 0)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = FormatNumber(cScour1.V_LA(i), 2)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = FormatNumber(cScour1.V_RA(i), 2)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
 
             iRow += 1
             sScourType = FormatNumber(cScour1.y_LA(i), 2)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = FormatNumber(cScour1.y_RA(i), 2)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = FormatNumber(cScour1.EL_LA(i), 2)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = FormatNumber(cScour1.EffFlow_LA(i), 1)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = FormatNumber(cScour1.EL_RA(i), 2)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = FormatNumber(cScour1.EffFlow_RA(i), 1)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             'LEFT ABUT HIRE CALCS...
             iRow += 1
             sScourType = FormatNumber(cScour1.HIRE_LA_CalcWidth(i), 2)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = FormatNumber(cScour1.HIRE_LA_Q_RATIO(i), 1)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = FormatNumber(cScour1.HIRE_LA_Q(i), 1)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = FormatNumber(cScour1.HIRE_LA_WA(i), 2)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = FormatNumber(cScour1.HIRE_LA_TW(i), 2)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = FormatNumber(cScour1.HIRE_LA_V(i), 2)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = FormatNumber(cScour1.HIRE_LA_y(i), 2)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = FormatNumber(cScour1.HIRE_LA_LtoYratio(i), 1)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             'RIGHT ABUT HIRE CALCS...
             iRow += 1
             sScourType = FormatNumber(cScour1.HIRE_RA_CalcWidth(i), 2)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = FormatNumber(cScour1.HIRE_RA_Q_RATIO(i), 1)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = FormatNumber(cScour1.HIRE_RA_Q(i), 1)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = FormatNumber(cScour1.HIRE_RA_WA(i), 2)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = FormatNumber(cScour1.HIRE_RA_TW(i), 2)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = FormatNumber(cScour1.HIRE_RA_V(i), 2)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = FormatNumber(cScour1.HIRE_RA_y(i), 2)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             iRow += 1
             sScourType = FormatNumber(cScour1.HIRE_RA_LtoYratio(i), 1)
-            AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+            modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
             ' The pier rows of the details table follow the last HIRE row. Both the label pass and
             ' the value pass restart from this row.
@@ -645,19 +645,19 @@ Public Class frmScour
                     For j = 1 To cScour1.NumPiers(i)
                         iRow += 1
                         sScourType = "Pier-" & j & " Station:" & FormatNumber(cScour1.Piers_Station(j), 2)
-                        AddScourDetailsfromFileOpen(iRow - 1, k, sScourType)
+                        modScour.AddScourDetailsfromFileOpen(iRow - 1, k, sScourType)
 
                         iRow += 1
                         sScourType = "Depth at Pier"
-                        AddScourDetailsfromFileOpen(iRow - 1, k, sScourType)
+                        modScour.AddScourDetailsfromFileOpen(iRow - 1, k, sScourType)
 
                         iRow += 1
                         sScourType = "CSU_K4"
-                        AddScourDetailsfromFileOpen(iRow - 1, k, sScourType)
+                        modScour.AddScourDetailsfromFileOpen(iRow - 1, k, sScourType)
 
                         iRow += 1
                         sScourType = "CSU_K_Total"
-                        AddScourDetailsfromFileOpen(iRow - 1, k, sScourType)
+                        modScour.AddScourDetailsfromFileOpen(iRow - 1, k, sScourType)
                     Next j
                 End If
             End If
@@ -668,15 +668,15 @@ Public Class frmScour
                     iRow += 1
                     iRow += 1
                     sScourType = FormatNumber(cScour1.DepthAtThePier(i, j), 2)
-                    AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+                    modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
                     iRow += 1
                     sScourType = FormatNumber(cScour1.CSU_K4(i, j), 2)
-                    AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+                    modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
 
                     iRow += 1
                     sScourType = FormatNumber(cScour1.CSU_KTotal(i, j), 2)
-                    AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
+                    modScour.AddScourDetailsfromFileOpen(iRow - 1, i, sScourType)
                 Next j
             End If
         Next i
@@ -689,12 +689,12 @@ Public Class frmScour
         ' In this block i is the row and iRow is the column, the reverse of their use elsewhere.
         ' The left abutment fills row 2 and the right abutment row 3, with K1, K2 Theta and K2 in
         ' columns 1 to 3. The pier block below also passes the row first and the column second.
-        AddPierCoefficientsfromFileOpen(i, iRow, sScourType)
+        modScour.AddPierCoefficientsfromFileOpen(i, iRow, sScourType)
 
         i = 2
         iRow = 2
         sScourType = FormatNumber(cScour1.Froehlich_K2_Theta_LA, 2)
-        AddPierCoefficientsfromFileOpen(i, iRow, sScourType)
+        modScour.AddPierCoefficientsfromFileOpen(i, iRow, sScourType)
 
         i = 2
         iRow = 3
@@ -705,18 +705,18 @@ Public Class frmScour
         Else
             sScourType = FormatNumber(cScour1.Froehlich_K2_LA, 2)
         End If
-        AddPierCoefficientsfromFileOpen(i, iRow, sScourType)
+        modScour.AddPierCoefficientsfromFileOpen(i, iRow, sScourType)
 
         'Right Abutment
         i = 3
         iRow = 1
         sScourType = FormatNumber(cScour1.Froehlich_K1_RA, 2)
-        AddPierCoefficientsfromFileOpen(i, iRow, sScourType)
+        modScour.AddPierCoefficientsfromFileOpen(i, iRow, sScourType)
 
         i = 3
         iRow = 2
         sScourType = FormatNumber(cScour1.Froehlich_K2_Theta_RA, 2)
-        AddPierCoefficientsfromFileOpen(i, iRow, sScourType)
+        modScour.AddPierCoefficientsfromFileOpen(i, iRow, sScourType)
 
         i = 3
         iRow = 3
@@ -725,7 +725,7 @@ Public Class frmScour
         Else
             sScourType = FormatNumber(cScour1.Froehlich_K2_RA, 2)
         End If
-        AddPierCoefficientsfromFileOpen(i, iRow, sScourType)
+        modScour.AddPierCoefficientsfromFileOpen(i, iRow, sScourType)
 
         ' Rows 1 to 4 hold the abutment coefficients, so the first pier row is 5.
         iStartRow = 4
@@ -741,30 +741,30 @@ Public Class frmScour
                 k = 0
                 iRow += 1
                 sScourType = "Pier-" & j & " Station:" & FormatNumber(cScour1.Piers_Station(j), 2)
-                AddPierCoefficientsfromFileOpen(iRow, k, sScourType)
+                modScour.AddPierCoefficientsfromFileOpen(iRow, k, sScourType)
                 iRow += 1
                 sScourType = "Bottom Elevation"
-                AddPierCoefficientsfromFileOpen(iRow, k, sScourType)
+                modScour.AddPierCoefficientsfromFileOpen(iRow, k, sScourType)
                 iRow += 1
                 sScourType = "Laursen"
-                AddPierCoefficientsfromFileOpen(iRow, k, sScourType)
+                modScour.AddPierCoefficientsfromFileOpen(iRow, k, sScourType)
                 k = 1
                 sScourType = "K1"
-                AddPierCoefficientsfromFileOpen(iRow, k, sScourType)
+                modScour.AddPierCoefficientsfromFileOpen(iRow, k, sScourType)
                 iRow += 1
                 iRow += 1
                 k = 0
                 sScourType = "CSU"
-                AddPierCoefficientsfromFileOpen(iRow, k, sScourType)
+                modScour.AddPierCoefficientsfromFileOpen(iRow, k, sScourType)
                 k = 1
                 sScourType = "K1"
-                AddPierCoefficientsfromFileOpen(iRow, k, sScourType)
+                modScour.AddPierCoefficientsfromFileOpen(iRow, k, sScourType)
                 k = 2
                 sScourType = "K2"
-                AddPierCoefficientsfromFileOpen(iRow, k, sScourType)
+                modScour.AddPierCoefficientsfromFileOpen(iRow, k, sScourType)
                 k = 3
                 sScourType = "K3"
-                AddPierCoefficientsfromFileOpen(iRow, k, sScourType)
+                modScour.AddPierCoefficientsfromFileOpen(iRow, k, sScourType)
                 iRow += 1
             Next j
 
@@ -778,24 +778,24 @@ Public Class frmScour
                 iRow += 1
                 iRow += 1
                 sScourType = FormatNumber(cScour1.Pier_Bottom_Elev(j), 2)
-                AddPierCoefficientsfromFileOpen(iRow, k, sScourType)
+                modScour.AddPierCoefficientsfromFileOpen(iRow, k, sScourType)
                 iRow += 1
                 k = 1
                 iRow += 1
                 sScourType = FormatNumber(cScour1.Laursen_Pier_K(j), 2)
-                AddPierCoefficientsfromFileOpen(iRow, k, sScourType)
+                modScour.AddPierCoefficientsfromFileOpen(iRow, k, sScourType)
                 iRow += 1
                 iRow += 1
                 k = 1
                 sScourType = FormatNumber(cScour1.CSU_K1(j), 2)
-                AddPierCoefficientsfromFileOpen(iRow, k, sScourType)
+                modScour.AddPierCoefficientsfromFileOpen(iRow, k, sScourType)
                 k = 2
                 sScourType = FormatNumber(cScour1.CSU_K2(j), 2)
-                AddPierCoefficientsfromFileOpen(iRow, k, sScourType)
+                modScour.AddPierCoefficientsfromFileOpen(iRow, k, sScourType)
 
                 k = 3
                 sScourType = FormatNumber(cScour1.CSU_K3(j), 2)
-                AddPierCoefficientsfromFileOpen(iRow, k, sScourType)
+                modScour.AddPierCoefficientsfromFileOpen(iRow, k, sScourType)
             Next j
         End If
     End Sub
@@ -878,7 +878,7 @@ Public Class frmScour
         j = 0
 
         'WE GRAB ALL THE Q/RP INPUT VALUES
-        For Each dr As DataRow In ScourDesignQsDT.Rows
+        For Each dr As DataRow In modScour.ScourDesignQsDT.Rows
             iRow = iRow + 1
             bUse = dr.Item("Use")
             If bUse = True Then
@@ -973,7 +973,7 @@ Public Class frmScour
         'exists. The ScourSummaryResultsDT Table is created when the Compute button is pressed...
         'So the existence of the 2nd column in the table makes sure that Compute has been pressed
         'and data exists...
-        If ScourSummaryResultsDT.Columns.Count < 2 Then
+        If modScour.ScourSummaryResultsDT.Columns.Count < 2 Then
             Exit Sub
         End If
 

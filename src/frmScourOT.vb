@@ -49,21 +49,21 @@ Public Class frmScourOT
         ' while the tables are rebuilt.
         frmScourPlot1OT.Hide()
         '*** clear the general info table and add the single row for this run
-        ScourGeneralInfoDT.Rows.Clear()
+        modScourOT.ScourGeneralInfoDT.Rows.Clear()
         ' This row is added before any check. If a check below exits, the general info table keeps
         ' one row with no values filled in.
-        Dim mrowSoil As DataRow = ScourGeneralInfoDT.NewRow()
-        ScourGeneralInfoDT.Rows.Add(mrowSoil)
+        Dim mrowSoil As DataRow = modScourOT.ScourGeneralInfoDT.NewRow()
+        modScourOT.ScourGeneralInfoDT.Rows.Add(mrowSoil)
 
         '*** Create the tables to to the outputs, link it to the DataGrid
-        CreateScourSummaryResultsDataTable()
-        LinkScourSummaryResultsTableToForm()
+        modScourOT.CreateScourSummaryResultsDataTable()
+        modScourOT.LinkScourSummaryResultsTableToForm()
 
-        CreateScourDetailsDataTable()
-        LinkScourDetailsTableToForm()
+        modScourOT.CreateScourDetailsDataTable()
+        modScourOT.LinkScourDetailsTableToForm()
 
-        CreateDataTableForPierCoefficients()
-        LinkPierCoefficientsTableToForm()
+        modScourOT.CreateDataTableForPierCoefficients()
+        modScourOT.LinkPierCoefficientsTableToForm()
 
         ' The error helpers show their own message and bring up the relevant input form. The
         ' caller only stops.
@@ -443,7 +443,7 @@ Public Class frmScourOT
         ' and the second is the grid column. Column 0 holds the labels and column k holds design
         ' flow k. iColIndex is 4 here, so the scour type goes to row 3 of column 0. That is the
         ' same row where each flow's contraction scour depth is written below.
-        AddSummaryResultsfromFileOpen(iColIndex - 1, iRowIndex, sLiveClearWater)
+        modScourOT.AddSummaryResultsfromFileOpen(iColIndex - 1, iRowIndex, sLiveClearWater)
         iColIndex += 1
         iColIndex += 1
         iColIndex += 1
@@ -459,19 +459,19 @@ Public Class frmScourOT
         If mcScour3.NumPiers(1) > 0 Then
             iColIndex += 1
             sValue = "Pier Scour"
-            AddSummaryResultsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddSummaryResultsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             For iPier = 1 To mcScour3.NumPiers(1)
                 iColIndex += 1
                 sValue = "Pier-" & iPier & " Station:" & FormatNumber(mcScour3.Piers_Station(iPier), 2)
-                AddSummaryResultsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+                modScourOT.AddSummaryResultsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
 
                 iColIndex += 1
                 sValue = "Laursen"
-                AddSummaryResultsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+                modScourOT.AddSummaryResultsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
 
                 iColIndex += 1
                 sValue = "CSU"
-                AddSummaryResultsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+                modScourOT.AddSummaryResultsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             Next
         End If
         ' For each flow, row 0 gets the return period and row 1 gets Q, and btnScourPlot_Click
@@ -482,10 +482,10 @@ Public Class frmScourOT
             ' add Row Label "FW_RP"
             iColIndex = 1
             sValue = mcScour3.FW_RP(iRowIndex)
-            AddSummaryResultsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddSummaryResultsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.FW_Q(iRowIndex), 0)
-            AddSummaryResultsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddSummaryResultsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             '** Skip 1 column because it gives a negative # output
             iColIndex = iColIndex + 2
             '** Common scour depth = Live or Clear Water
@@ -495,30 +495,30 @@ Public Class frmScourOT
                 sValue = FormatNumber(mcScour3.ClearWaterYs(iRowIndex), 1)
             End If
 
-            AddSummaryResultsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddSummaryResultsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             ' Stepping by 2 leaves rows 4 and 7 unwritten by this loop. They sit between the
             ' contraction scour row and each abutment pair.
             iColIndex = iColIndex + 2
             sValue = FormatNumber(mcScour3.ys_Froehlich_LA(iRowIndex), 1)
-            AddSummaryResultsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddSummaryResultsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex = iColIndex + 1
             If mcScour3.HIRE_LA_NotApplicable(iRowIndex) Then
                 sValue = "N/A"
             Else
                 sValue = FormatNumber(mcScour3.HIRE_LA_ys(iRowIndex), 1)
             End If
-            AddSummaryResultsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddSummaryResultsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
 
             iColIndex = iColIndex + 2
             sValue = FormatNumber(mcScour3.ys_Froehlich_RA(iRowIndex), 1)
-            AddSummaryResultsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddSummaryResultsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex = iColIndex + 1
             If mcScour3.HIRE_RA_NotApplicable(iRowIndex) Then
                 sValue = "N/A"
             Else
                 sValue = FormatNumber(mcScour3.HIRE_RA_ys(iRowIndex), 1)
             End If
-            AddSummaryResultsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddSummaryResultsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
 
             If mcScour3.NumPiers(1) > 0 Then
                 iColIndex = iColIndex + 1
@@ -528,10 +528,10 @@ Public Class frmScourOT
                     iColIndex += 1
                     iColIndex += 1
                     sValue = FormatNumber(mcScour3.LaursenPierScour(iRowIndex, iPier), 1)
-                    AddSummaryResultsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+                    modScourOT.AddSummaryResultsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
                     iColIndex += 1
                     sValue = FormatNumber(mcScour3.CSU_PierScour(iRowIndex, iPier), 1)
-                    AddSummaryResultsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+                    modScourOT.AddSummaryResultsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
                 Next
 
             End If
@@ -547,192 +547,192 @@ Public Class frmScourOT
             ' add Row Label "FW_RP"
             iColIndex = 1
             sValue = mcScour3.FW_RP(iRowIndex)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.FW_Q(iRowIndex), 0)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.Bridge_Q(iRowIndex), 0)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.Q_Overtop_Left(iRowIndex), 0)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.Q_Overtop_Right(iRowIndex), 0)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.FW_ValleyStage(iRowIndex), 2)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.FW_ValleyDepth(iRowIndex), 2)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.BridgeStage(iRowIndex), 2)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.FW_QL(iRowIndex), 0)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.FW_QCH(iRowIndex), 0)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.FW_QR(iRowIndex), 0)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.FW_Qcheck(iRowIndex), 0)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.W1(iRowIndex), 2)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.MainChannel_WettedArea(iRowIndex), 2)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.MainChannel_Average_y(iRowIndex), 2)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.MainChannel_Average_V(iRowIndex), 2)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.MainChannel_Vc(iRowIndex), 2)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             '***
             iColIndex += 1
             sValue = mcScour3.LiveBedOrClearWaterByCalc(iRowIndex)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.W2Elev(iRowIndex), 2)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.W2Left(iRowIndex), 2)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.W2Right(iRowIndex), 2)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.BWidth(iRowIndex), 2)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.LeftValleyBStation(iRowIndex), 2)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.RightValleyBStation(iRowIndex), 2)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             If mcScour3.LiveBed = True Then
                 sValue = FormatNumber(mcScour3.LiveBedY2(iRowIndex), 2)
             Else
                 sValue = FormatNumber(mcScour3.ClearWaterY2(iRowIndex), 2)
             End If
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.An2Skew(iRowIndex), 1)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.CSU_V1(iRowIndex), 2)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.Qa(iRowIndex), 0)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.Qb(iRowIndex), 0)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.Qc(iRowIndex), 0)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.QCheckAbut(iRowIndex), 0)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.WAa(iRowIndex), 2)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.WAc(iRowIndex), 2)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.TWa(iRowIndex), 2)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.TWc(iRowIndex), 2)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.Qe_LA(iRowIndex), 0)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.Qe_RA(iRowIndex), 0)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.V_LA(iRowIndex), 2)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.V_RA(iRowIndex), 2)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.y_LA(iRowIndex), 2)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.y_RA(iRowIndex), 2)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.EL_LA(iRowIndex), 2)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.EffFlow_LA(iRowIndex), 1)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.EL_RA(iRowIndex), 2)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.EffFlow_RA(iRowIndex), 1)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.HIRE_LA_CalcWidth(iRowIndex), 2)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.HIRE_LA_Q_RATIO(iRowIndex), 1)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.HIRE_LA_Q(iRowIndex), 1)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.HIRE_LA_WA(iRowIndex), 2)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.HIRE_LA_TW(iRowIndex), 2)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.HIRE_LA_V(iRowIndex), 2)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.HIRE_LA_y(iRowIndex), 2)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.HIRE_LA_LtoYratio(iRowIndex), 1)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.HIRE_RA_CalcWidth(iRowIndex), 2)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.HIRE_RA_Q_RATIO(iRowIndex), 1)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.HIRE_RA_Q(iRowIndex), 1)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.HIRE_RA_WA(iRowIndex), 2)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.HIRE_RA_TW(iRowIndex), 2)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.HIRE_RA_V(iRowIndex), 2)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.HIRE_RA_y(iRowIndex), 2)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
             iColIndex += 1
             sValue = FormatNumber(mcScour3.HIRE_RA_LtoYratio(iRowIndex), 1)
-            AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+            modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
 
             ' save for future PIER variables
             iCurrentRow = iColIndex    ' save the Main Scour Details column count as the starting point of the next Pier variables
@@ -749,16 +749,16 @@ Public Class frmScourOT
                     For iPier = 1 To mcScour3.NumPiers(iRowIndex)
                         iColIndex += 1
                         sValue = "Pier-" & iPier & " Station:" & FormatNumber(mcScour3.Piers_Station(iPier), 2)
-                        AddScourDetailsfromFileOpen(iColIndex - 1, iColumn, sValue)
+                        modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iColumn, sValue)
                         iColIndex += 1
                         sValue = "Depth at Pier"
-                        AddScourDetailsfromFileOpen(iColIndex - 1, iColumn, sValue)
+                        modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iColumn, sValue)
                         iColIndex += 1
                         sValue = "CSU_K4"
-                        AddScourDetailsfromFileOpen(iColIndex - 1, iColumn, sValue)
+                        modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iColumn, sValue)
                         iColIndex += 1
                         sValue = "CSU_K_Total"
-                        AddScourDetailsfromFileOpen(iColIndex - 1, iColumn, sValue)
+                        modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iColumn, sValue)
                     Next
                 End If
             End If
@@ -771,13 +771,13 @@ Public Class frmScourOT
                     iColIndex += 1
                     iColIndex += 1
                     sValue = FormatNumber(mcScour3.DepthAtThePier(iRowIndex, iPier), 2)
-                    AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+                    modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
                     iColIndex += 1
                     sValue = FormatNumber(mcScour3.CSU_K4(iRowIndex, iPier), 2)
-                    AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+                    modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
                     iColIndex += 1
                     sValue = FormatNumber(mcScour3.CSU_KTotal(iRowIndex, iPier), 2)
-                    AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
+                    modScourOT.AddScourDetailsfromFileOpen(iColIndex - 1, iRowIndex, sValue)
                 Next
             End If
 
@@ -793,13 +793,13 @@ Public Class frmScourOT
         ' 3. They are written once, not per flow, as the tab label states.
         iColIndex = 1
         sValue = FormatNumber(mcScour3.Froehlich_K1_LA, 2)
-        AddPierCoefficientsfromFileOpen(iRowIndex, iColIndex, sValue)
+        modScourOT.AddPierCoefficientsfromFileOpen(iRowIndex, iColIndex, sValue)
         '*****
         iRowIndex = 2
         iColIndex = 2
 
         sValue = FormatNumber(mcScour3.Froehlich_K2_Theta_LA, 2)
-        AddPierCoefficientsfromFileOpen(iRowIndex, iColIndex, sValue)
+        modScourOT.AddPierCoefficientsfromFileOpen(iRowIndex, iColIndex, sValue)
 
         iRowIndex = 2
         iColIndex = 3
@@ -811,20 +811,20 @@ Public Class frmScourOT
         Else
             sValue = FormatNumber(mcScour3.Froehlich_K2_LA, 2)
         End If
-        AddPierCoefficientsfromFileOpen(iRowIndex, iColIndex, sValue)
+        modScourOT.AddPierCoefficientsfromFileOpen(iRowIndex, iColIndex, sValue)
 
         '***** second ITEM
         iRowIndex = 3
         iColIndex = 1
         sValue = FormatNumber(mcScour3.Froehlich_K1_RA, 2)
-        AddPierCoefficientsfromFileOpen(iRowIndex, iColIndex, sValue)
+        modScourOT.AddPierCoefficientsfromFileOpen(iRowIndex, iColIndex, sValue)
 
         '*****
         iRowIndex = 3
         iColIndex = 2
 
         sValue = FormatNumber(mcScour3.Froehlich_K2_Theta_RA, 2)
-        AddPierCoefficientsfromFileOpen(iRowIndex, iColIndex, sValue)
+        modScourOT.AddPierCoefficientsfromFileOpen(iRowIndex, iColIndex, sValue)
 
         iRowIndex = 3
         iColIndex = 3
@@ -833,7 +833,7 @@ Public Class frmScourOT
         Else
             sValue = FormatNumber(mcScour3.Froehlich_K2_RA, 2)
         End If
-        AddPierCoefficientsfromFileOpen(iRowIndex, iColIndex, sValue)
+        modScourOT.AddPierCoefficientsfromFileOpen(iRowIndex, iColIndex, sValue)
 
         '*****
         iCol = 4   ' starting row for Pier
@@ -848,32 +848,32 @@ Public Class frmScourOT
                 iColumn = 0
                 iColIndex += 1
                 sValue = "Pier-" & iPier & " Station:" & FormatNumber(mcScour3.Piers_Station(iPier), 2)
-                AddPierCoefficientsfromFileOpen(iColIndex, iColumn, sValue)
+                modScourOT.AddPierCoefficientsfromFileOpen(iColIndex, iColumn, sValue)
                 iColIndex += 1
                 sValue = "Bottom Elevation"
-                AddPierCoefficientsfromFileOpen(iColIndex, iColumn, sValue)
+                modScourOT.AddPierCoefficientsfromFileOpen(iColIndex, iColumn, sValue)
                 iColIndex += 1
                 sValue = "Laursen"
-                AddPierCoefficientsfromFileOpen(iColIndex, iColumn, sValue)
+                modScourOT.AddPierCoefficientsfromFileOpen(iColIndex, iColumn, sValue)
                 iColumn = 1                     ' Column for K1 ONLY -- K1 is second column to a "laursen" row.
                 sValue = "K1"
-                AddPierCoefficientsfromFileOpen(iColIndex, iColumn, sValue)
+                modScourOT.AddPierCoefficientsfromFileOpen(iColIndex, iColumn, sValue)
 
                 ' NOW for CSU pier -- common entries for S&R CSU values
                 iColIndex += 1
                 iColIndex += 1 ' empty row to separate laursen from CSU pier data point values
                 iColumn = 0
                 sValue = "CSU"
-                AddPierCoefficientsfromFileOpen(iColIndex, iColumn, sValue)
+                modScourOT.AddPierCoefficientsfromFileOpen(iColIndex, iColumn, sValue)
                 iColumn = 1
                 sValue = "K1"
-                AddPierCoefficientsfromFileOpen(iColIndex, iColumn, sValue)
+                modScourOT.AddPierCoefficientsfromFileOpen(iColIndex, iColumn, sValue)
                 iColumn = 2
                 sValue = "K2"
-                AddPierCoefficientsfromFileOpen(iColIndex, iColumn, sValue)
+                modScourOT.AddPierCoefficientsfromFileOpen(iColIndex, iColumn, sValue)
                 iColumn = 3
                 sValue = "K3"
-                AddPierCoefficientsfromFileOpen(iColIndex, iColumn, sValue)
+                modScourOT.AddPierCoefficientsfromFileOpen(iColIndex, iColumn, sValue)
                 iColIndex += 1
             Next
             '' 2ND loop for pier laursen and CSU data
@@ -886,25 +886,25 @@ Public Class frmScourOT
                 iColIndex += 1  ' Go to BOTTOM ELEVATION ROW -- first row for new pier
                 iColIndex += 1
                 sValue = FormatNumber(mcScour3.Pier_Bottom_Elev(iPier), 2)
-                AddPierCoefficientsfromFileOpen(iColIndex, iColumn, sValue)
+                modScourOT.AddPierCoefficientsfromFileOpen(iColIndex, iColumn, sValue)
                 iColIndex += 1
                 iColumn = 1
                 iColIndex += 1  '  Laursen K1 row
                 sValue = FormatNumber(mcScour3.Laursen_Pier_K(iPier), 2)
-                AddPierCoefficientsfromFileOpen(iColIndex, iColumn, sValue)
+                modScourOT.AddPierCoefficientsfromFileOpen(iColIndex, iColumn, sValue)
 
                 ' NOW for CSU pier -- common entries for S&R CSU values
                 iColIndex += 1
                 iColIndex += 1 ' empty row to separate laursen from CSU pier data point values
                 iColumn = 1
                 sValue = FormatNumber(mcScour3.CSU_K1(iPier), 2)
-                AddPierCoefficientsfromFileOpen(iColIndex, iColumn, sValue)
+                modScourOT.AddPierCoefficientsfromFileOpen(iColIndex, iColumn, sValue)
                 iColumn = 2
                 sValue = FormatNumber(mcScour3.CSU_K2(iPier), 2)
-                AddPierCoefficientsfromFileOpen(iColIndex, iColumn, sValue)
+                modScourOT.AddPierCoefficientsfromFileOpen(iColIndex, iColumn, sValue)
                 iColumn = 3
                 sValue = FormatNumber(mcScour3.CSU_K3(iPier), 2)
-                AddPierCoefficientsfromFileOpen(iColIndex, iColumn, sValue)
+                modScourOT.AddPierCoefficientsfromFileOpen(iColIndex, iColumn, sValue)
             Next
 
         End If
@@ -989,7 +989,7 @@ Public Class frmScourOT
 
         iIndex = 0
 
-        For Each row As DataRow In ScourDesignQsDT.Rows
+        For Each row As DataRow In modScourOT.ScourDesignQsDT.Rows
 
             ' each row is a single row of the Design Q table
             iScour += 1
@@ -1129,7 +1129,7 @@ Public Class frmScourOT
 
         ' A summary with fewer than two columns holds only the label column and has no flow to
         ' plot.
-        If ScourSummaryResultsDT.Columns.Count < 2 Then
+        If modScourOT.ScourSummaryResultsDT.Columns.Count < 2 Then
             Exit Sub
         End If
 

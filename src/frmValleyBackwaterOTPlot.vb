@@ -10,7 +10,7 @@ Public Class frmValleyBackwaterOTPlot
     End Sub
     Private Sub btnPlotTheFloodway_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPlotTheFloodway.Click
         Panel1.Refresh()
-        PlotTheData()
+        modValleyBackwaterOTPlot.PlotTheData()
     End Sub
     Private Sub btnPrintThePlot_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrintThePlot.Click
         ' Set before ShowDialog so the chooser prints this plot.
@@ -20,7 +20,7 @@ Public Class frmValleyBackwaterOTPlot
     End Sub
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         Timer1.Enabled = False
-        PlotTheData()
+        modValleyBackwaterOTPlot.PlotTheData()
     End Sub
     Private Sub frmValleyBackwaterOTPlot_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Outer minus client height is title bar and frame, e.g. 600 - 561 = 39, placing the
@@ -38,7 +38,7 @@ Public Class frmValleyBackwaterOTPlot
         If ResizingForm = True Then Exit Sub
         ' Refresh blanks the panel first so the plot drawn after it stays.
         Panel1.Refresh()
-        PlotTheData()
+        modValleyBackwaterOTPlot.PlotTheData()
     End Sub
 
     Private Sub frmValleyBackwaterOTPlot_ResizeBegin(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeBegin
@@ -48,6 +48,6 @@ Public Class frmValleyBackwaterOTPlot
     Private Sub frmValleyBackwaterOTPlot_ResizeEnd(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeEnd
         ResizingForm = False
         Panel1.Refresh()
-        PlotTheData()
+        modValleyBackwaterOTPlot.PlotTheData()
     End Sub
 End Class

@@ -14,7 +14,7 @@ Public Class frmValleyBackwaterPlot
     End Sub
     Private Sub btnPlotTheFloodway_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPlotTheFloodway.Click
         Panel1.Refresh()
-        PlotTheData()
+        modValleyBackwaterPlot.PlotTheData()
     End Sub
     Private Sub btnPrintThePlot_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrintThePlot.Click
         frmSelectPrinter1.WhichToPrint = WhatToPrint.BackwaterValleyPlot
@@ -24,7 +24,7 @@ Public Class frmValleyBackwaterPlot
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         ' Turned off first so one timer start gives one plot.
         Timer1.Enabled = False
-        PlotTheData()
+        modValleyBackwaterPlot.PlotTheData()
     End Sub
     Private Sub frmValleyBackwaterPlot_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim nHeight As Single = frmMain.Size.Height - frmMain.ClientSize.Height 'This gives the height of the top of the form
@@ -42,7 +42,7 @@ Public Class frmValleyBackwaterPlot
         If ResizingForm = True Then Exit Sub
         ' Refresh blanks the panel now so the plot drawn next is not erased.
         Panel1.Refresh()
-        PlotTheData()
+        modValleyBackwaterPlot.PlotTheData()
     End Sub
 
     Private Sub frmValleyBackwaterPlot_ResizeBegin(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeBegin
@@ -52,6 +52,6 @@ Public Class frmValleyBackwaterPlot
     Private Sub frmValleyBackwaterPlot_ResizeEnd(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeEnd
         ResizingForm = False
         Panel1.Refresh()
-        PlotTheData()
+        modValleyBackwaterPlot.PlotTheData()
     End Sub
 End Class

@@ -192,7 +192,7 @@ Public Class frmValleyCrossSection
 
         Dim iRow As Integer = 0
         iRow = StartRow
-        PasteClipBoardIntoDataTable(iRow)
+        modValleyCrossSection.PasteClipBoardIntoDataTable(iRow)
     End Sub
 
     Private Sub GridPopUpContextMenuStrip_ItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
@@ -267,7 +267,7 @@ Public Class frmValleyCrossSection
     End Sub
 
     Public Sub InsertBlankRows(ByVal NumRows As Integer)
-        InsertEmptyRowsIntoDataTable(InsertRowsStartRow, NumRows)
+        modValleyCrossSection.InsertEmptyRowsIntoDataTable(InsertRowsStartRow, NumRows)
     End Sub
 
     Public Sub DeleteValuesInSelectedCells()

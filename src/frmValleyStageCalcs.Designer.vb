@@ -54,7 +54,6 @@ Partial Class frmValleyStageCalcs
         '
         Me.dgStageCalcs.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
             Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.dgStageCalcs.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells
         Me.dgStageCalcs.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.dgStageCalcs.Location = New System.Drawing.Point(13, 42)
         Me.dgStageCalcs.Margin = New System.Windows.Forms.Padding(4)

@@ -371,15 +371,15 @@ Public Class frmValleyStageCalcs
         ' ===================================================================================
         ' Set the module level variables 
         ' ===================================================================================
-        PicBox = Panel1
-        mcValleyXSec = oXsecData
-        RP = dRow.Cells(0).Value.ToString.Trim
-        Q = dRow.Cells(1).Value.ToString.Trim
-        Stage = sStage
-        Depth = dRow.Cells(3).Value.ToString.Trim
-        PlotWSLine = True
+        modPlotValleyStageCalc.PicBox = Panel1
+        modPlotValleyStageCalc.mcValleyXSec = oXsecData
+        modPlotValleyStageCalc.RP = dRow.Cells(0).Value.ToString.Trim
+        modPlotValleyStageCalc.Q = dRow.Cells(1).Value.ToString.Trim
+        modPlotValleyStageCalc.Stage = sStage
+        modPlotValleyStageCalc.Depth = dRow.Cells(3).Value.ToString.Trim
+        modPlotValleyStageCalc.PlotWSLine = True
         ' Draws to the panel, not to a printer.
-        ToPrinter = False
+        modPlotValleyStageCalc.ToPrinter = False
         ActivePlot = True
         HasPlotDone = True
     End Sub
@@ -530,7 +530,7 @@ Public Class frmValleyStageCalcs
         frmInsert.ShowDialog()
     End Sub
     Sub InsertBlankRows(NumRows As Integer)
-        InsertEmptyRowsIntoDataTable(InsertRowsStartRow, NumRows)
+        modValleyStageCalcs.InsertEmptyRowsIntoDataTable(InsertRowsStartRow, NumRows)
     End Sub
     Sub PasteFromClipBoard()
         ' check to see what has been clicked before trying to paste
@@ -546,7 +546,7 @@ Public Class frmValleyStageCalcs
         Dim iGridRowCount As Integer = 0
         iGridRowCount = StartRow
         ' The selected grid row index is used directly as the table row to paste at.
-        PasteClipBoardIntoDataTable(iGridRowCount)
+        modValleyStageCalcs.PasteClipBoardIntoDataTable(iGridRowCount)
     End Sub
 
 End Class

@@ -162,7 +162,7 @@ Module modBridgePiers
             ' PierNum is only the display position 1..N. ArrayNum is what identifies the pier in
             ' Piers.
             MyDataRow.Item("PierNum") = i 'In the DataGrid this is the row number of the pier
-            MyDataRow.Item("Station") = Piers.Station(ActualArrayNum)
+            MyDataRow.Item("Station") = Piers.PierStation(ActualArrayNum)
             MyDataRow.Item("Elevation") = Piers.PierTOP(ActualArrayNum)
             MyDataRow.Item("PierType") = GetPierName(Piers.PierType(ActualArrayNum))
             MyDataRow.Item("Width") = Piers.PierWidth(ActualArrayNum)

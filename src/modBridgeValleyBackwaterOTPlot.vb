@@ -499,7 +499,7 @@ Module modBridgeValleyBackwaterOTPlot
             iPX = cPiers.SortedIndex(i)
             dW = cPiers.PierWidth(iPX) / 2#
             'Use the channel width to find the Upstream Stationing
-            MdSta = cPiers.Item(iPX)
+            MdSta = cPiers.PierStation(iPX)
             ' The pier base is the lower of the ground elevations at the two pier faces, so on a
             ' sloping bed the rectangle reaches the ground on both sides.
             BtSta = xdata.ElevFromStation(MdSta - dW)
@@ -1140,7 +1140,7 @@ Module modBridgeValleyBackwaterOTPlot
             iPX = cPiers.SortedIndex(i)
             dW = cPiers.PierWidth(iPX) / 2#
             'Use the channel width to find the Upstream Stationing
-            MdSta = cPiers.Item(iPX)
+            MdSta = cPiers.PierStation(iPX)
             BtSta = xdata.ElevFromStation(MdSta - dW)
             TpSta = xdata.ElevFromStation(MdSta + dW)
             If TpSta < BtSta Then

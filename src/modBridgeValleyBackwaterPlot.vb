@@ -477,7 +477,7 @@ Module modBridgeValleyBackwaterPlot
             Dim pierrect As System.Drawing.Rectangle
             Dim pierlowY As Single
 
-            wetrefElev = cPiers.PierLocation(iPnum)
+            wetrefElev = cPiers.PierStation(iPnum)
             eleftbankstn = xdata.ElevFromStation(wetrefElev - pW)
             erightbankstn = xdata.ElevFromStation(wetrefElev + pW)
             ' The lower of the two edge ground elevations becomes the pier base, so the hatch
@@ -1114,7 +1114,7 @@ Module modBridgeValleyBackwaterPlot
             Dim pierrect As System.Drawing.Rectangle
             Dim pierlowY As Single
 
-            wetrefElev = cPiers.PierLocation(iPnum)
+            wetrefElev = cPiers.PierStation(iPnum)
             eleftbankstn = xdata.ElevFromStation(wetrefElev - pW)
             erightbankstn = xdata.ElevFromStation(wetrefElev + pW)
             ' The lower edge elevation becomes the pier base, so the hatch meets the ground on

@@ -596,7 +596,7 @@ Module modPlotBridgeCrossSection
             iloc = cPiers.SortedIndex(i) 'pier index for rectangle coordinates
             tdepth = cPiers.PierWidth(iloc) 'use tdepth here for width
             tdepth = tdepth / 2
-            tstation = cPiers.Item(iloc) 'always in station
+            tstation = cPiers.PierStation(iloc) 'always in station
             tbotelev = xdata.ElevFromStation((tstation - tdepth))
             ttopelev = xdata.ElevFromStation((tstation + tdepth))
             If (ttopelev < tbotelev) Then tbotelev = ttopelev

@@ -300,7 +300,7 @@ Module modPrintScourResultsNoOT
 
         Dim hasdata As Boolean = False
 
-        For Each DR In DTScourPierCoefficents.Rows
+        For Each DR In modScour.DTScourPierCoefficents.Rows
 
             ct = ct + 1
 
@@ -336,7 +336,7 @@ Module modPrintScourResultsNoOT
         Dim DR As DataRow
         Dim hasdata As Boolean = False
 
-        For Each DR In ScourDetailsDT.Rows
+        For Each DR In modScour.ScourDetailsDT.Rows
 
             hasdata = False
 
@@ -366,7 +366,7 @@ Module modPrintScourResultsNoOT
 
         Dim hasdata As Boolean = False
 
-        For Each DR In ScourSummaryResultsDT.Rows
+        For Each DR In modScour.ScourSummaryResultsDT.Rows
 
             hasdata = False
 
@@ -485,7 +485,7 @@ Module modPrintScourResultsNoOT
         Dim DR As DataRow
 
         Dim hasdata As Boolean = False
-        For Each DR In ScourGeneralInfoDT.Rows
+        For Each DR In modScour.ScourGeneralInfoDT.Rows
             hasdata = False
             OneLine = New XSectionValues
             For Each item In DR.ItemArray

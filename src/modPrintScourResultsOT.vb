@@ -356,7 +356,7 @@ Module modPrintScourResultsOT
         Dim tstr As String
 
         ' Loop through the DTScourPierCoefficents Data Table
-        For Each myDR In DTScourPierCoefficents.Rows
+        For Each myDR In modScourOT.DTScourPierCoefficents.Rows
 
             i += 1
             ' The first row of the data table is never printed.
@@ -412,7 +412,7 @@ Module modPrintScourResultsOT
         Dim tstr As String
 
         ' Loop through the ScourDetailsDT Data Table
-        For Each myDR In ScourDetailsDT.Rows
+        For Each myDR In modScourOT.ScourDetailsDT.Rows
 
             AddThisLine = False
 
@@ -464,7 +464,7 @@ Module modPrintScourResultsOT
         Dim tstr As String
 
         ' Loop through the ScourSummaryResults Data Table
-        For Each myDR In ScourSummaryResultsDT.Rows
+        For Each myDR In modScourOT.ScourSummaryResultsDT.Rows
 
             AddThisLine = False
 
@@ -633,7 +633,7 @@ Module modPrintScourResultsOT
         Dim tstr As String
 
         ' Loop through the ScourGeneralInfoDT Data Table
-        For Each myDR In ScourGeneralInfoDT.Rows
+        For Each myDR In modScourOT.ScourGeneralInfoDT.Rows
 
             ' Make sure we put in something in this line with each new line
             AddThisLine = False

@@ -287,7 +287,7 @@ Module modPrtPiers
             PierLine = New XSectionValues
             ' The printed number is the position in sorted order, not the pier's storage index.
             PierLine.ALine.Add(CStr(Piernum)) 'pier #
-            PierLine.ALine.Add(CStr(Piers.PierSTA(aLine))) 'station
+            PierLine.ALine.Add(CStr(Piers.PierStation(aLine))) 'station
             PierLine.ALine.Add(CStr(Piers.PierTOP(aLine))) 'top elevation
             PierLine.ALine.Add(modIBCPiers.GetPierName(Piers.PierType(aLine))) 'pier type
             PierLine.ALine.Add(Piers.PierWidth(aLine))
