@@ -235,10 +235,12 @@ Module modBackWater
 
         ' Removes from the last column backwards, so the index taken on each pass always exists.
         ' The loop stops when only Parameter is left, and the fixed parameter rows stay in place.
+        frmBackWater1.dgBackWaterCols.DataSource = Nothing
         Do While Not BackwaterCalcsDT.Columns.Count = 1
             j = BackwaterCalcsDT.Columns.Count - 1
             BackwaterCalcsDT.Columns.RemoveAt(j)
         Loop
+        BindGridToTable(frmBackWater1.dgBackWaterCols, BackwaterCalcsDT)
     End Sub
 
     ''' <summary>
@@ -280,6 +282,7 @@ Module modBackWater
             newColumn.DataType = Type.GetType("System.String")
             newColumn.DefaultValue = ""
             BackwaterCalcsDT.Columns.Add(newColumn)
+            BindGridToTable(frmBackWater1.dgBackWaterCols, BackwaterCalcsDT)
 
             ' The grid column is styled by index straight after the table column is added, so this
             ' relies on the grid already holding a bound column at index j. Header text is left

@@ -260,10 +260,12 @@ Module modBackwaterOT
 
         ' Removes from the last column backwards, so the index taken on each pass always exists.
         ' The loop stops when only Parameter is left, and the parameter rows stay in place.
+        frmBackwaterOT1.dgBackWaterOT.DataSource = Nothing
         Do While Not BackwaterCalcsDT.Columns.Count = 1
             j = BackwaterCalcsDT.Columns.Count - 1
             BackwaterCalcsDT.Columns.RemoveAt(j)
         Loop
+        BindGridToTable(frmBackwaterOT1.dgBackWaterOT, BackwaterCalcsDT)
     End Sub
 
     ''' <summary>
@@ -311,6 +313,7 @@ Module modBackwaterOT
             newColumn.DataType = Type.GetType("System.String")
             newColumn.DefaultValue = ""
             BackwaterCalcsDT.Columns.Add(newColumn)
+            BindGridToTable(frmBackwaterOT1.dgBackWaterOT, BackwaterCalcsDT)
 
             ' The grid column is styled by index straight after the table column is added, so this
             ' relies on the grid already holding a bound column at index j. Header text is left

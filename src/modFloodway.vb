@@ -283,9 +283,11 @@ Module modFloodway
 
         ' The early exit above is required because Do ... Loop Until runs its body once before
         ' testing. Without it the Parameter column itself would be removed.
+        frmFloodway1.dgFloodwayCalcs.DataSource = Nothing
         Do
             FloodwayCalcsDataTable.Columns.RemoveAt(FloodwayCalcsDataTable.Columns.Count - 1)
         Loop Until FloodwayCalcsDataTable.Columns.Count = 1
+        BindGridToTable(frmFloodway1.dgFloodwayCalcs, FloodwayCalcsDataTable)
 
     End Sub
 
@@ -326,6 +328,7 @@ Module modFloodway
             TmpDCol.DataType = System.Type.GetType("System.String")
             TmpDCol.DefaultValue = ""
             FloodwayCalcsDataTable.Columns.Add(TmpDCol)
+        BindGridToTable(frmFloodway1.dgFloodwayCalcs, FloodwayCalcsDataTable)
 
             ' change heading so header text is as desired and sort mode to NotSortable.
             frmFloodway1.dgFloodwayCalcs.Columns(j).SortMode = DataGridViewColumnSortMode.NotSortable

@@ -2,6 +2,23 @@ Option Strict On
 Option Explicit On
 
 Module modGridPopUp
+    ''' <summary>
+    ''' Mono's DataGridView does not follow columns added to or removed from its bound table: bind
+    ''' the table again when the two differ, with the headers (the captions) and the styles that the
+    ''' link routines give each column.
+    ''' </summary>
+    Sub BindGridToTable(ByVal TheGrid As Windows.Forms.DataGridView, ByVal TheTable As DataTable)
+        If TheGrid.DataSource Is TheTable AndAlso TheGrid.Columns.Count = TheTable.Columns.Count Then Exit Sub
+        TheGrid.DataSource = Nothing
+        TheGrid.DataSource = TheTable
+        For i As Integer = 0 To TheTable.Columns.Count - 1
+            TheGrid.Columns(i).HeaderText = TheTable.Columns(i).Caption
+            TheGrid.Columns(i).SortMode = Windows.Forms.DataGridViewColumnSortMode.NotSortable
+            TheGrid.Columns(i).DefaultCellStyle.Alignment = Windows.Forms.DataGridViewContentAlignment.MiddleRight
+            TheGrid.Columns(i).HeaderCell.Style.Alignment = Windows.Forms.DataGridViewContentAlignment.MiddleRight
+        Next
+    End Sub
+
     ' Routine used by the context menu on the Tailwater datagrids
     'located on frmValleyRatingCurve. The Tailwater Coordinate data grid
     'and the Tailwater Elevation - Discharge data grid.

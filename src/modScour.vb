@@ -649,6 +649,7 @@ Module modScour
             DC.DataType = System.Type.GetType("System.String")
             DC.DefaultValue = ""
             ScourSummaryResultsDT.Columns.Add(DC)
+            BindGridToTable(frmScour1.dgScourSummaryResults, ScourSummaryResultsDT)
 
             ' The grid column at index j exists only because the bound grid adds a column when the
             ' table gains one. Its header is not set from Caption here; Caption and name are both
@@ -680,6 +681,7 @@ Module modScour
             DC.DataType = System.Type.GetType("System.String")
             DC.DefaultValue = ""
             ScourDetailsDT.Columns.Add(DC)
+            BindGridToTable(frmScour1.dgScourDetails, ScourDetailsDT)
             frmScour1.dgScourDetails.Columns(j).SortMode = DataGridViewColumnSortMode.NotSortable
             frmScour1.dgScourDetails.Columns(j).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
             frmScour1.dgScourDetails.Columns(j).HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
@@ -704,6 +706,7 @@ Module modScour
             DC.DataType = System.Type.GetType("System.String")
             DC.DefaultValue = ""
             DTScourPierCoefficents.Columns.Add(DC)
+            BindGridToTable(frmScour1.dgPierCoefficients, DTScourPierCoefficents)
 
             frmScour1.dgPierCoefficients.Columns(j).SortMode = DataGridViewColumnSortMode.NotSortable
             frmScour1.dgPierCoefficients.Columns(j).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight

@@ -672,6 +672,7 @@ Module modScourOT
             myColumn.DataType = System.Type.GetType("System.String")
             myColumn.DefaultValue = ""
             ScourSummaryResultsDT.Columns.Add(myColumn)
+            BindGridToTable(frmScourOT1.dgScourSummaryResults, ScourSummaryResultsDT)
 
             ' The table is bound to the grid, so adding the column gives the grid a matching
             ' column at index j. It gets the same styling as the columns set up at startup.
@@ -704,6 +705,7 @@ Module modScourOT
             myColumn.DataType = System.Type.GetType("System.String")
             myColumn.DefaultValue = ""
             ScourDetailsDT.Columns.Add(myColumn)
+            BindGridToTable(frmScourOT1.dgScourDetails, ScourDetailsDT)
 
             frmScourOT1.dgScourDetails.Columns(j).SortMode = DataGridViewColumnSortMode.NotSortable
             frmScourOT1.dgScourDetails.Columns(j).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
@@ -734,6 +736,7 @@ Module modScourOT
             myColumn.DataType = System.Type.GetType("System.String")
             myColumn.DefaultValue = ""
             DTScourPierCoefficents.Columns.Add(myColumn)
+            BindGridToTable(frmScourOT1.dgPierCoefficients, DTScourPierCoefficents)
 
             frmScourOT1.dgPierCoefficients.Columns(j).SortMode = DataGridViewColumnSortMode.NotSortable
             frmScourOT1.dgPierCoefficients.Columns(j).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight

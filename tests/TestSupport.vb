@@ -1,13 +1,34 @@
+Imports System.Reflection
 Imports System.Threading
 
 ''' <summary>
-''' Runs every test body on one UI thread with a message loop, starts the program's forms once
-''' as frmMain's load does, and answers the program's message boxes, recording their texts.
+''' Runs every test body on one UI thread with a message loop, starts the program once by showing
+''' frmMain, and answers the program's dialogs: a message box is closed and its
+''' text recorded, a file dialog is given FileToPick.
 ''' </summary>
 Module TestSupport
     Private UiThread As Thread
     Private UiControl As Control
     Private Started As Boolean
+    Private ReadOnly Shown As New List(Of String)
+    Public FileToPick As String
+
+    Private Function FieldOf(ByVal o As Object, ByVal t As Type, ByVal name As String) As Object
+        Return t.GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(o)
+    End Function
+
+    Private Sub AnswerDialogs(ByVal sender As Object, ByVal e As EventArgs)
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If f.GetType().Name = "MessageBoxForm" Then
+                Shown.Add(CStr(FieldOf(f, f.GetType(), "msgbox_text")))
+                f.Close()
+            ElseIf f.GetType().Name = "DialogForm" AndAlso TypeOf FieldOf(f, f.GetType(), "owner") Is FileDialog Then
+                Dim dlg As Object = FieldOf(f, f.GetType(), "owner")
+                CType(FieldOf(dlg, GetType(FileDialog), "fileNameComboBox"), ComboBox).Text = FileToPick
+                CType(FieldOf(dlg, GetType(FileDialog), "openSaveButton"), Button).PerformClick()
+            End If
+        Next
+    End Sub
 
     Public Sub OnUi(ByVal body As Action)
         If UiThread Is Nothing Then
@@ -15,6 +36,10 @@ Module TestSupport
             UiThread = New Thread(Sub()
                                       UiControl = New Control()
                                       UiControl.CreateControl()
+                                      Dim t As New System.Windows.Forms.Timer()
+                                      t.Interval = 50
+                                      AddHandler t.Tick, AddressOf AnswerDialogs
+                                      t.Start()
                                       ready.Set()
                                       Application.Run()
                                   End Sub)
@@ -28,7 +53,7 @@ Module TestSupport
                              Try
                                  If Not Started Then
                                      Started = True
-                                     modStartUp.StartupInitialization()
+                                     My.Forms.frmMain.Show() ' its Load runs the start-up
                                  End If
                                  body()
                              Catch ex As Exception
@@ -39,41 +64,24 @@ Module TestSupport
     End Sub
 
     ''' <summary>
-    ''' Runs body on the UI thread; each message box it shows is closed and its text returned.
+    ''' Runs body on the UI thread and returns the texts of the message boxes it showed.
     ''' </summary>
     Public Function Messages(ByVal body As Action) As List(Of String)
         Dim texts As New List(Of String)
         OnUi(Sub()
-                 Dim t As New System.Windows.Forms.Timer()
-                 t.Interval = 50
-                 AddHandler t.Tick, Sub()
-                                        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                            If f.GetType().Name = "MessageBoxForm" Then
-                                                texts.Add(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
-                                                f.Close()
-                                            End If
-                                        Next
-                                    End Sub
-                 t.Start()
-                 Try
-                     body()
-                 Finally
-                     t.Stop()
-                 End Try
+                 Shown.Clear()
+                 body()
+                 texts.AddRange(Shown)
              End Sub)
         Return texts
     End Function
 
     ''' <summary>
-    ''' Opens a project file from tests/data as File > Open does.
+    ''' Opens a project file from tests/data through File > Open.
     ''' </summary>
     Public Sub OpenProject(ByVal name As String)
-        Dim path As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", name)
-        Dim header As String = ""
-        FileOpen(1, path, OpenMode.Input)
-        Input(1, header)
-        Input(1, header)
-        modFileHandling.OpenAZallerelBridgeHydraulicsDataFile(path)
+        FileToPick = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", name)
+        My.Forms.frmMain.ShowTheFileOpenDialog()
     End Sub
 
     ''' <summary>
