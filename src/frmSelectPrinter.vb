@@ -42,10 +42,11 @@ Public Class frmSelectPrinter
     End Sub
 
     ''' <summary>
-    ''' Hides rather than closes, so the form and its choices stay alive for the next use.
+    ''' Ends the modal dialog; a dialog shown with ShowDialog is hidden, not disposed, so the form
+    ''' and its choices stay alive for the next use.
     ''' </summary>
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
-        Me.Hide()
+        Me.DialogResult = DialogResult.Cancel
     End Sub
 
     Private Sub btnPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrint.Click
@@ -151,10 +152,10 @@ Public Class frmSelectPrinter
             Case Is = WhatToPrint.DesignQTable
                 modPrintDesignQTable.SendToPrinter(bPrintPreview)
         End Select
-        ' With preview the dialog stays visible; without it, the dialog hides even when
+        ' With preview the dialog stays visible; without it, the dialog closes even when
         ' WhichToPrint matched no case.
         If bPrintPreview = False Then
-            Me.Hide()
+            Me.DialogResult = DialogResult.OK
         End If
 
     End Sub

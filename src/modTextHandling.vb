@@ -1,7 +1,7 @@
 Module modTextHandling
     ''' <summary>
-    ''' Breaks a text into an array of lines: line feeds are removed, tabs become spaces and the
-    ''' text is split at carriage returns. Element 0 stays empty and trailing blank lines are dropped.
+    ''' Breaks a text into an array of lines: tabs become spaces and the text is split at CRLF, CR
+    ''' or LF (a Mono TextBox separates its lines with LF alone). Element 0 stays empty and trailing blank lines are dropped.
     ''' </summary>
     Public Sub TextToBodies(ByRef TextIn As String, ByRef TextOut() As String)
         Dim St As String
@@ -14,15 +14,13 @@ Module modTextHandling
         TextOut(0) = ""
         If (Trim(TextIn) = "") Then Exit Sub
 
-        SS = TextIn
+        SS = TextIn.Replace(vbCrLf, vbCr).Replace(vbLf, vbCr)
 
         '--- remove line feeds
         i = 0
         i = InStr(1, SS, vbLf, CompareMethod.Text)
 
         While (i > 0)
-            ' Removing line feeds turns CRLF into CR, so the CR split below handles Windows line
-            ' endings; text using bare LF ends up as one line.
             St = Left(SS, (i - 1))
             SE = Mid(SS, (i + 1))
             SS = St + SE
