@@ -190,13 +190,12 @@ Module modBridgeCrossSection
         'the get() method can't yet handle this situation
         Dim tmp0 As String = ""
         If Not (Clipboard.ContainsText(TextDataFormat.Text)) Then Exit Sub
-        tmp0 = Clipboard.GetText(TextDataFormat.Text)
+        tmp0 = Clipboard.GetText(TextDataFormat.Text).Replace(vbCrLf, vbCr).Replace(vbLf, vbCr)
         If tmp0.Trim = String.Empty Then Exit Sub
         tmp0 = tmp0.Trim
         Dim linesOfText(0) As String
         linesOfText(0) = ""
-        ' Lines are split on CR only. The LF of each CRLF stays at the start of the next line and
-        ' is removed by the Trim below.
+        ' Lines are split on CR; CRLF and LF line ends were turned into CR above.
         If InStr(tmp0, vbCr) Then
             linesOfText = Split(tmp0, vbCr)
         End If

@@ -135,7 +135,7 @@ Module modDesignQTable
         Dim tmpstr As String = ""
         If Not Clipboard.ContainsText(TextDataFormat.Text) Then Exit Sub
 
-        tmpstr = Clipboard.GetText(TextDataFormat.Text)
+        tmpstr = Clipboard.GetText(TextDataFormat.Text).Replace(vbCrLf, vbCr).Replace(vbLf, vbCr)
         If tmpstr.Trim = String.Empty Then Exit Sub
         tmpstr = tmpstr.Trim
 

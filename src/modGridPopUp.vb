@@ -32,8 +32,12 @@ Module modGridPopUp
         lngsrows = -1
         GetFirstSelectedRowInGrid = lngsrows
 
-        'Find number of selected rows
-        irow = TheGrid.GetCellCount(Windows.Forms.DataGridViewElementStates.Selected)
+        ' The insert and paste callers change the table next: a pending cell edit (Mono starts one
+        ' on a click) is committed now, into its own row.
+        TheGrid.EndEdit()
+
+        'Find number of selected cells (Mono's GetCellCount leaves out the cells of selected rows)
+        irow = TheGrid.SelectedCells.Count
 
         'Exit routine if no rows selected
         If irow < 1 Then Exit Function

@@ -136,14 +136,13 @@ Module modOverFlowProfile
         ' Without text on the clipboard nothing is pasted.
         If Clipboard.ContainsText(System.Windows.Forms.TextDataFormat.Text) Then
 
-            clipText = Clipboard.GetText(System.Windows.Forms.TextDataFormat.Text)
+            clipText = Clipboard.GetText(System.Windows.Forms.TextDataFormat.Text).Replace(vbCrLf, vbCr).Replace(vbLf, vbCr)
             If clipText.Trim = String.Empty Then Exit Sub
             clipText = clipText.Trim  ' get rid of trailing and leading spaces
             ReDim strings(0)
             strings(0) = clipText
 
-            ' Lines are split on CR. A trailing LF on each piece is removed by the per-line Trim
-            ' below.
+            ' Lines are split on CR; CRLF and LF line ends were turned into CR above.
             If InStr(clipText, vbCr) Then
                 strings = Split(clipText, vbCr)
             End If
@@ -213,7 +212,7 @@ Module modOverFlowProfile
 
         If Clipboard.ContainsText(System.Windows.Forms.TextDataFormat.Text) Then
 
-            clipText = Clipboard.GetText(System.Windows.Forms.TextDataFormat.Text)
+            clipText = Clipboard.GetText(System.Windows.Forms.TextDataFormat.Text).Replace(vbCrLf, vbCr).Replace(vbLf, vbCr)
             If clipText.Trim = String.Empty Then Exit Sub
             clipText = clipText.Trim  ' get rid of trailing and leading spaces
             ReDim strings(0)

@@ -198,7 +198,7 @@ Module modValleyCrossSection
 
         If Clipboard.ContainsText(TextDataFormat.Text) = False Then Exit Sub
 
-        ClipBoardRow = Clipboard.GetText(TextDataFormat.Text)
+        ClipBoardRow = Clipboard.GetText(TextDataFormat.Text).Replace(vbCrLf, vbCr).Replace(vbLf, vbCr)
 
         ' A whitespace-only clipboard is ignored. The outer Trim also drops blank lines at the
         ' start and end.
@@ -213,8 +213,7 @@ Module modValleyCrossSection
 
         ReDim ParsedCB(0)
         ParsedCB(0) = ClipBoardRow
-        ' Lines are split on CR only. The LF left over from a CRLF pair is removed by the Trim on
-        ' each line below.
+        ' Lines are split on CR; CRLF and LF line ends were turned into CR above.
         If InStr(ClipBoardRow, vbCr) Then
             ParsedCB = Split(ClipBoardRow, Chr(13))
         End If

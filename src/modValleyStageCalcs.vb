@@ -130,7 +130,7 @@ Module modValleyStageCalcs
 
         If Clipboard.ContainsText(TextDataFormat.Text) = False Then Exit Sub
 
-        ClipBoardRow = Clipboard.GetText(TextDataFormat.Text)
+        ClipBoardRow = Clipboard.GetText(TextDataFormat.Text).Replace(vbCrLf, vbCr).Replace(vbLf, vbCr)
 
         If ClipBoardRow.Trim = String.Empty Then Exit Sub
         ClipBoardRow = ClipBoardRow.Trim
@@ -145,8 +145,7 @@ Module modValleyStageCalcs
 
         ReDim ParsedCB(0)
         ParsedCB(0) = ClipBoardRow
-        ' Lines are split on CR only. The LF from a CRLF pair is removed by the Trim on each line
-        ' below.
+        ' Lines are split on CR; CRLF and LF line ends were turned into CR above.
         If InStr(ClipBoardRow, vbCr) Then
             ParsedCB = Split(ClipBoardRow, Chr(13))
         End If

@@ -4,7 +4,7 @@ Imports System.Threading
 ''' <summary>
 ''' Runs every test body on one UI thread with a message loop, starts the program once by showing
 ''' frmMain, and answers the program's dialogs: a message box is closed and its
-''' text recorded, a file dialog is given FileToPick.
+''' text recorded, a file dialog is given FileToPick, the insert-rows dialog RowsToInsert.
 ''' </summary>
 Module TestSupport
     Private UiThread As Thread
@@ -12,6 +12,7 @@ Module TestSupport
     Private Started As Boolean
     Private ReadOnly Shown As New List(Of String)
     Public FileToPick As String
+    Public RowsToInsert As String = "1"
 
     Private Function FieldOf(ByVal o As Object, ByVal t As Type, ByVal name As String) As Object
         Return t.GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(o)
@@ -26,6 +27,9 @@ Module TestSupport
                 Dim dlg As Object = FieldOf(f, f.GetType(), "owner")
                 CType(FieldOf(dlg, GetType(FileDialog), "fileNameComboBox"), ComboBox).Text = FileToPick
                 CType(FieldOf(dlg, GetType(FileDialog), "openSaveButton"), Button).PerformClick()
+            ElseIf TypeOf f Is frmInsertRows Then
+                CType(f, frmInsertRows).txtNumberOfRows.Text = RowsToInsert
+                CType(f, frmInsertRows).btnInsert.PerformClick()
             End If
         Next
     End Sub
