@@ -207,7 +207,7 @@ Public Class cPlotOverbankRoadGradeProfile
             strl = strl & ", Q(cfs)=" & msDesignQ
             strl = strl & ", Q-Bridge(cfs)=" & msQBridge
             strl = strl & ", Q-Overflow(cfs)=" & msQOT
-            strl = strl & ", Overflow Stage(cfs)=" & FormatNumber(mdQOTElev, 2)
+            strl = strl & ", Overflow Stage(ft)=" & FormatNumber(mdQOTElev, 2)
             strl = strl & ", Maximum Overflow Depth(ft)=" & FormatNumber(mdOTMaxDepth, 2)
             twipsx = HorMargin
             ev.Graphics.DrawString(strl, printFont, Brushes.Black, twipsx, tMargin)
@@ -753,7 +753,7 @@ Public Class cPlotOverbankRoadGradeProfile
             tstr = tstr & ", Q(cfs)=" & msDesignQ
             tstr = tstr & ", Q-Bridge(cfs)=" & msQBridge
             tstr = tstr & ", Q-Overflow(cfs)=" & msQOT
-            tstr = tstr & ", Overflow Stage(cfs)=" & FormatNumber(mdQOTElev, 2)
+            tstr = tstr & ", Overflow Stage(ft)=" & FormatNumber(mdQOTElev, 2)
             tstr = tstr & ", Maximum Overflow Depth(ft)=" & FormatNumber(mdOTMaxDepth, 2)
             ' The parameter line shares the row of the Elevation label and starts just past it.
             xst = xst + g.MeasureString(strl & "0", PicBox.Font).Width

@@ -568,7 +568,7 @@ Module modBridgeValleyBackwaterPlot
         xmin = ev.Graphics.MeasureString("0", PicBox.Font).Width
         x1Val = mXP(0)
         ' Left-axis labels show elevation, meaning depth plus dLowValleyElev, with two decimals.
-        yvalue = dLowValleyElev - mYDatMin - xvalue
+        yvalue = mYDatMin + dLowValleyElev - xvalue
         'H-ATD
         For LineNum = 0 To lNumYGridLines
             yvalue = yvalue + xvalue
@@ -1195,7 +1195,7 @@ Module modBridgeValleyBackwaterPlot
         y1Val = mYP(0) - ymajor
         xmin = g.MeasureString("0", PicBox.Font).Width
         x1Val = mXP(0)
-        ymin = dLowValleyElev - mYDatMin - yvalue
+        ymin = mYDatMin + dLowValleyElev - yvalue
         'H-ATD
         For LineNum = 0 To lNumYGridLines
             ymin = ymin + yvalue

@@ -1161,43 +1161,43 @@ End Sub
         i = 0
         '-------------------------------------------------------------------------------------
         DText = frmSiteIdentification1.txtDesignNumber.Text.Trim
-        WriteLine(1, s, i, DText)
+        WriteLine(1, s, i, ReplaceQuotes(DText))
         '-------------------------------------------------------------------------------------
         i = 1
         DText = frmSiteIdentification1.txtProjectNumber.Text.Trim
-        WriteLine(1, s, i, DText)
+        WriteLine(1, s, i, ReplaceQuotes(DText))
         '-------------------------------------------------------------------------------------
         i = 2
         DText = frmSiteIdentification1.txtDesignedBy.Text.Trim
-        WriteLine(1, s, i, DText)
+        WriteLine(1, s, i, ReplaceQuotes(DText))
         '-------------------------------------------------------------------------------------
         i = 3
         DText = frmSiteIdentification1.txtOver.Text.Trim
-        WriteLine(1, s, i, DText)
+        WriteLine(1, s, i, ReplaceQuotes(DText))
         '-------------------------------------------------------------------------------------
         i = 4
         DText = frmSiteIdentification1.txtFileNumber.Text.Trim
-        WriteLine(1, s, i, DText)
+        WriteLine(1, s, i, ReplaceQuotes(DText))
         '-------------------------------------------------------------------------------------
         i = 5
         DText = frmSiteIdentification1.txtQuarter.Text.Trim
-        WriteLine(1, s, i, DText)
+        WriteLine(1, s, i, ReplaceQuotes(DText))
         '-------------------------------------------------------------------------------------
         i = 6
         DText = frmSiteIdentification1.txtSection.Text.Trim
-        WriteLine(1, s, i, DText)
+        WriteLine(1, s, i, ReplaceQuotes(DText))
         '-------------------------------------------------------------------------------------
         i = 7
         DText = frmSiteIdentification1.txtTownship.Text.Trim
-        WriteLine(1, s, i, DText)
+        WriteLine(1, s, i, ReplaceQuotes(DText))
         '-------------------------------------------------------------------------------------
         i = 8
         DText = frmSiteIdentification1.txtRange.Text.Trim
-        WriteLine(1, s, i, DText)
+        WriteLine(1, s, i, ReplaceQuotes(DText))
         '-------------------------------------------------------------------------------------
         i = 12
         DText = frmSiteIdentification1.txtProjectTitle.Text.Trim
-        WriteLine(1, s, i, DText)
+        WriteLine(1, s, i, ReplaceQuotes(DText))
         '-------------------------------------------------------------------------------------
 
 
@@ -1211,7 +1211,7 @@ End Sub
         'Writeout County information
         '----------------------------------------------------------------------------------
         Dim CountyText As String = Trim(frmSiteIdentification1.cmboCounty.Text)
-        WriteLine(1, "[SITEIDCOUNTY]", CountyText)
+        WriteLine(1, "[SITEIDCOUNTY]", ReplaceQuotes(CountyText))
     End Sub
 #End Region
 #End Region

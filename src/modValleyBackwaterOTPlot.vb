@@ -163,7 +163,7 @@ Module modValleyBackwaterOTPlot
             FormatNumber(mcBWOT.BWOT_QOT(lStage), 0)
         sPrintString = sPrintString & ", h*(ft)= " & FormatNumber(mcBWOT.Backwater.BWOT_Hbw(lStage), 2)
         sPrintString = sPrintString & ", Valley Stage = " & FormatNumber(mcBWOT.Backwater.BW_ValleyStage(lStage), 2)
-        sPrintString = sPrintString & ", Qa(cfs)=(ft)" & FormatNumber(mcBWOT.Backwater.BW_Qa(lStage), 0)
+        sPrintString = sPrintString & ", Qa(cfs)=" & FormatNumber(mcBWOT.Backwater.BW_Qa(lStage), 0)
         sPrintString = sPrintString & ", Qb(cfs)=" & FormatNumber(mcBWOT.Backwater.BW_Qb(lStage), 0)
         sPrintString = sPrintString & ", Qc(cfs)=" & FormatNumber(mcBWOT.Backwater.BW_Qc(lStage), 0)
 

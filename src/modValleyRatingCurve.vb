@@ -47,7 +47,7 @@ Module modValleyRatingCurve
         Mtcolumn = New DataColumn
         Mtcolumn.AllowDBNull = True
         Mtcolumn.ColumnName = "Area"
-        Mtcolumn.Caption = "Area" & vbCrLf & "(ft^2/s)"
+        Mtcolumn.Caption = "Area" & vbCrLf & "(ft^2)"
         Mtcolumn.DataType = System.Type.GetType("System.String")
         Mtcolumn.DefaultValue = ""
         TWRatingCurveDT.Columns.Add(Mtcolumn)
