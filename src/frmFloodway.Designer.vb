@@ -74,7 +74,7 @@ Partial Class frmFloodway
         Me.dgFloodwayDesignQs.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.dgFloodwayDesignQs.Location = New System.Drawing.Point(6, 41)
         Me.dgFloodwayDesignQs.RowHeadersWidth = 24
-        Me.dgFloodwayDesignQs.Size = New System.Drawing.Size(285, 220)
+        Me.dgFloodwayDesignQs.Size = New System.Drawing.Size(335, 220)
         Me.dgFloodwayDesignQs.Name = "dgFloodwayDesignQs"
         Me.dgFloodwayDesignQs.TabIndex = 2
         '
@@ -102,7 +102,7 @@ Partial Class frmFloodway
         Me.GroupBox1.Controls.Add(Me.Label4)
         Me.GroupBox1.Controls.Add(Me.txtRightEncroachmentStation)
         Me.GroupBox1.Location = New System.Drawing.Point(6, 305)
-        Me.GroupBox1.Size = New System.Drawing.Size(285, 150)
+        Me.GroupBox1.Size = New System.Drawing.Size(335, 150)
         Me.GroupBox1.Text = "Encroachment Stations"
         Me.GroupBox1.Name = "GroupBox1"
         Me.GroupBox1.TabIndex = 5
@@ -159,7 +159,7 @@ Partial Class frmFloodway
         'btnComputeFloodway
         '
         Me.btnComputeFloodway.AutoSize = True
-        Me.btnComputeFloodway.Location = New System.Drawing.Point(299, 9)
+        Me.btnComputeFloodway.Location = New System.Drawing.Point(349, 9)
         Me.btnComputeFloodway.Size = New System.Drawing.Size(151, 35)
         Me.btnComputeFloodway.Text = "Compute Floodway"
         Me.btnComputeFloodway.UseVisualStyleBackColor = True
@@ -169,7 +169,7 @@ Partial Class frmFloodway
         'btnPrintTheTable
         '
         Me.btnPrintTheTable.AutoSize = True
-        Me.btnPrintTheTable.Location = New System.Drawing.Point(468, 9)
+        Me.btnPrintTheTable.Location = New System.Drawing.Point(518, 9)
         Me.btnPrintTheTable.Size = New System.Drawing.Size(113, 35)
         Me.btnPrintTheTable.Text = "Print the Table"
         Me.btnPrintTheTable.UseVisualStyleBackColor = True
@@ -179,7 +179,7 @@ Partial Class frmFloodway
         'btnPlotTheFloodway
         '
         Me.btnPlotTheFloodway.AutoSize = True
-        Me.btnPlotTheFloodway.Location = New System.Drawing.Point(599, 9)
+        Me.btnPlotTheFloodway.Location = New System.Drawing.Point(649, 9)
         Me.btnPlotTheFloodway.Size = New System.Drawing.Size(151, 35)
         Me.btnPlotTheFloodway.Text = "Plot the Floodway"
         Me.btnPlotTheFloodway.UseVisualStyleBackColor = True
@@ -189,7 +189,7 @@ Partial Class frmFloodway
         'Label5
         '
         Me.Label5.AutoSize = True
-        Me.Label5.Location = New System.Drawing.Point(299, 55)
+        Me.Label5.Location = New System.Drawing.Point(349, 55)
         Me.Label5.Text = "Mode:"
         Me.Label5.Name = "Label5"
         Me.Label5.TabIndex = 15
@@ -197,14 +197,14 @@ Partial Class frmFloodway
         'lblCompMode
         '
         Me.lblCompMode.AutoSize = True
-        Me.lblCompMode.Location = New System.Drawing.Point(350, 55)
+        Me.lblCompMode.Location = New System.Drawing.Point(400, 55)
         Me.lblCompMode.Name = "lblCompMode"
         Me.lblCompMode.TabIndex = 16
         '
         'Label6
         '
         Me.Label6.AutoSize = True
-        Me.Label6.Location = New System.Drawing.Point(420, 55)
+        Me.Label6.Location = New System.Drawing.Point(470, 55)
         Me.Label6.Text = "Allowable Rise (ft):"
         Me.Label6.Name = "Label6"
         Me.Label6.TabIndex = 17
@@ -212,14 +212,14 @@ Partial Class frmFloodway
         'lblAllowableRise
         '
         Me.lblAllowableRise.AutoSize = True
-        Me.lblAllowableRise.Location = New System.Drawing.Point(550, 55)
+        Me.lblAllowableRise.Location = New System.Drawing.Point(600, 55)
         Me.lblAllowableRise.Name = "lblAllowableRise"
         Me.lblAllowableRise.TabIndex = 18
         '
         'Label7
         '
         Me.Label7.AutoSize = True
-        Me.Label7.Location = New System.Drawing.Point(299, 78)
+        Me.Label7.Location = New System.Drawing.Point(349, 78)
         Me.Label7.Text = "Left Station (ft):"
         Me.Label7.Name = "Label7"
         Me.Label7.TabIndex = 19
@@ -227,14 +227,14 @@ Partial Class frmFloodway
         'lblEncroachmentManStationLeft
         '
         Me.lblEncroachmentManStationLeft.AutoSize = True
-        Me.lblEncroachmentManStationLeft.Location = New System.Drawing.Point(420, 78)
+        Me.lblEncroachmentManStationLeft.Location = New System.Drawing.Point(470, 78)
         Me.lblEncroachmentManStationLeft.Name = "lblEncroachmentManStationLeft"
         Me.lblEncroachmentManStationLeft.TabIndex = 20
         '
         'Label8
         '
         Me.Label8.AutoSize = True
-        Me.Label8.Location = New System.Drawing.Point(500, 78)
+        Me.Label8.Location = New System.Drawing.Point(550, 78)
         Me.Label8.Text = "Right Station (ft):"
         Me.Label8.Name = "Label8"
         Me.Label8.TabIndex = 21
@@ -242,7 +242,7 @@ Partial Class frmFloodway
         'lblEncroachmentManStationRight
         '
         Me.lblEncroachmentManStationRight.AutoSize = True
-        Me.lblEncroachmentManStationRight.Location = New System.Drawing.Point(630, 78)
+        Me.lblEncroachmentManStationRight.Location = New System.Drawing.Point(680, 78)
         Me.lblEncroachmentManStationRight.Name = "lblEncroachmentManStationRight"
         Me.lblEncroachmentManStationRight.TabIndex = 22
         '
@@ -255,7 +255,7 @@ Partial Class frmFloodway
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.dgFloodwayCalcs.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells
         Me.dgFloodwayCalcs.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
-        Me.dgFloodwayCalcs.Location = New System.Drawing.Point(299, 100)
+        Me.dgFloodwayCalcs.Location = New System.Drawing.Point(349, 100)
         Me.dgFloodwayCalcs.ReadOnly = True
         Me.dgFloodwayCalcs.RowHeadersWidth = 24
         Me.dgFloodwayCalcs.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.CellSelect
@@ -267,7 +267,7 @@ Partial Class frmFloodway
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(8.0!, 16.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(895, 710)
+        Me.ClientSize = New System.Drawing.Size(945, 710)
         Me.Controls.Add(Me.dgFloodwayCalcs)
         Me.Controls.Add(Me.lblEncroachmentManStationRight)
         Me.Controls.Add(Me.Label8)

@@ -17,6 +17,13 @@ Module modGridPopUp
             TheGrid.Columns(i).DefaultCellStyle.Alignment = Windows.Forms.DataGridViewContentAlignment.MiddleRight
             TheGrid.Columns(i).HeaderCell.Style.Alignment = Windows.Forms.DataGridViewContentAlignment.MiddleRight
         Next
+        ' Nor does it size its columns to their cells (AllCells) once bound: size them now and
+        ' whenever a value of the table changes.
+        TheGrid.AutoResizeColumns()
+        If TheGrid.Tag IsNot TheTable Then
+            TheGrid.Tag = TheTable
+            AddHandler TheTable.ColumnChanged, Sub(sender As Object, e As DataColumnChangeEventArgs) TheGrid.AutoResizeColumn(e.Column.Ordinal)
+        End If
     End Sub
 
     ' Routine used by the context menu on the Tailwater datagrids
