@@ -4,7 +4,7 @@ Imports System.Threading
 ''' <summary>
 ''' Runs every test body on one UI thread with a message loop, starts the program once by showing
 ''' frmMain, and answers the program's dialogs: a message box is closed and its
-''' text recorded, a file dialog is given FileToPick, the insert-rows dialog RowsToInsert.
+''' text recorded (so is an exception in the message loop), a file dialog is given FileToPick, the insert-rows dialog RowsToInsert, the copy-design-Q dialog its Copy.
 ''' </summary>
 Module TestSupport
     Private UiThread As Thread
@@ -27,6 +27,8 @@ Module TestSupport
                 Dim dlg As Object = FieldOf(f, f.GetType(), "owner")
                 CType(FieldOf(dlg, GetType(FileDialog), "fileNameComboBox"), ComboBox).Text = FileToPick
                 CType(FieldOf(dlg, GetType(FileDialog), "openSaveButton"), Button).PerformClick()
+            ElseIf TypeOf f Is frmCopyDesignQsTo Then
+                CType(f, frmCopyDesignQsTo).Button1.PerformClick()
             ElseIf TypeOf f Is frmInsertRows Then
                 CType(f, frmInsertRows).txtNumberOfRows.Text = RowsToInsert
                 CType(f, frmInsertRows).btnInsert.PerformClick()
@@ -43,6 +45,7 @@ Module TestSupport
                                       Dim t As New System.Windows.Forms.Timer()
                                       t.Interval = 50
                                       AddHandler t.Tick, AddressOf AnswerDialogs
+                                      AddHandler Application.ThreadException, Sub(s, e) Shown.Add(e.Exception.ToString())
                                       t.Start()
                                       ready.Set()
                                       Application.Run()
