@@ -96,6 +96,7 @@ Public Class ComputeTests
                      FileToPick = path
                      My.Forms.frmMain.ShowTheFileOpenDialog()
                      Assert.Equal({"0.09", "0.12", "0.15"}, RowTexts(modBackWater.BackwaterCalcsDT, 2))
+                     Assert.Equal({"Auto", "1.0"}, {frmFloodway1.lblCompMode.Text, frmFloodway1.lblAllowableRise.Text})
                      For Each g In {frmBackWater1.dgBackWaterCols, frmBackwaterOT1.dgBackWaterOT, frmScour1.dgScourSummaryResults, frmFloodway1.dgFloodwayCalcs}
                          Assert.Equal(CType(g.DataSource, DataTable).Columns.Count, g.Columns.Count)
                          Assert.True(g.Columns.Count > 1)

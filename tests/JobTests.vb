@@ -112,4 +112,24 @@ Public Class JobTests
                      Assert.Contains("between 0.10 and 1.0", My.Forms.frmBackwaterLimitations.TextBox1.Text)
                  End Sub)
     End Sub
+
+    <Fact>
+    Public Sub HelpHandsTheManualToTheViewer()
+        Dim record As String = IO.Path.Combine(IO.Path.GetTempPath(), "quanovio_help.txt")
+        Dim viewer As String = IO.Path.Combine(IO.Path.GetTempPath(), "quanovio_viewer.sh")
+        IO.File.WriteAllText(viewer, "#!/bin/sh" & vbLf & "echo ""$PWD/$1"" > " & record & vbLf)
+        Process.Start("chmod", "+x " & viewer).WaitForExit()
+        IO.File.Delete(record)
+        Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", viewer)
+        Environment.CurrentDirectory = AppDomain.CurrentDomain.BaseDirectory
+        Dim shown = Messages(Sub() My.Forms.frmMain.AboutToolStripMenuItem.PerformClick())
+        For i = 1 To 50
+            If IO.File.Exists(record) AndAlso IO.File.ReadAllText(record) <> "" Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Dim manual As String = IO.File.ReadAllText(record).Trim()
+        Assert.Empty(shown)
+        Assert.EndsWith("/ZallerelBridgeBackwaterSoftwareUsersManualV3_0.pdf", manual)
+        Assert.True(IO.File.Exists(manual))
+    End Sub
 End Class

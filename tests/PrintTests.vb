@@ -55,7 +55,7 @@ Public Class PrintTests
                      frmFloodway1.btnComputeFloodway.PerformClick()
                      frmFloodway1.dgFloodwayCalcs.CurrentCell = frmFloodway1.dgFloodwayCalcs(1, 0)
                      frmFloodway1.btnPlotTheFloodway.PerformClick()
-                     For Each b In {frmSiteIdentification1.btnPrint, frmDesignQTable1.btnPrint, frmPlotTheFloodway1.btnPrintThePlot}
+                     For Each b In {frmSiteIdentification1.btnPrint, frmDesignQTable1.btnPrint, frmPlotTheFloodway1.btnPrintThePlot, frmFloodway1.btnPrintTheTable}
                          Dim since = DateTime.UtcNow.AddSeconds(-1)
                          Assert.True(AnswerPrintDialog(b, Function() frmSelectPrinter1.btnPrint), b.Name)
                          texts.Add(PrintedText(since))
@@ -68,5 +68,6 @@ Public Class PrintTests
         Assert.Matches("First comment line\.\s*\n\s*Second comment line\.", texts(0))
         Assert.Contains("Regional regression equations", texts(1))
         Assert.Contains("ZALLEREL FLOODWAY", texts(2))
+        Assert.Matches("Natural Stage \(ft\)\s+102\.73", texts(3))
     End Sub
 End Class
