@@ -1,6 +1,15 @@
+''' <summary>
+''' The About form (its read-only text box and OK button), showing the limits that the backwater
+''' code checks.
+''' </summary>
 Public Class frmBackwaterLimitations
+    Inherits frmAbout
 
-    Public Sub LoadTextBox()
+    Public Sub New()
+        Me.Text = "Zallerel DOT Bridge Backwater Limitations"
+    End Sub
+
+    Public Shadows Sub LoadTextBox()
         Dim tmptext As String = ""
 
         tmptext = "The backwater computations check these limits:" & vbCrLf & vbCrLf
@@ -17,13 +26,4 @@ Public Class frmBackwaterLimitations
 
     End Sub
 
-    Private Sub btnOK_Click(sender As System.Object, e As System.EventArgs) Handles btnOK.Click
-        Me.Hide()
-    End Sub
-
-    Private Sub frmBackwaterLimitations_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        ' The form is hidden rather than closed, so it can be shown again.
-        e.Cancel = True
-        Me.Hide()
-    End Sub
 End Class
