@@ -297,8 +297,9 @@ L0:
     End Sub
 
     ''' <summary>
-    ''' Fills 1-based arrays of Q values and return periods from the rows marked Use of DesignQsDT (the backwater design Q table when none is given); on any
-    ''' rejected row it stops at that row, sets bIsError to True and sErrMsg to a message.
+    ''' Fills 1-based arrays of Q values and return periods from the rows marked Use of DesignQsDT
+    ''' (the backwater design Q table when none is given); on any rejected row it stops at that
+    ''' row, sets bIsError to True and sErrMsg to a message.
     ''' </summary>
     Public Sub GetQRPValues(ByRef dQValues() As Double, ByRef sRPs() As String, _
                             ByRef bIsError As Boolean, ByRef sErrMsg As String, Optional ByVal DesignQsDT As DataTable = Nothing)

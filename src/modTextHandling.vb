@@ -1,7 +1,8 @@
 Module modTextHandling
     ''' <summary>
     ''' Breaks a text into an array of lines: tabs become spaces and the text is split at CRLF, CR
-    ''' or LF (a Mono TextBox separates its lines with LF alone). Element 0 stays empty and trailing blank lines are dropped.
+    ''' or LF (a Mono TextBox separates its lines with LF alone). Element 0 stays empty and
+    ''' trailing blank lines are dropped.
     ''' </summary>
     Public Sub TextToBodies(ByRef TextIn As String, ByRef TextOut() As String)
         Dim St As String
