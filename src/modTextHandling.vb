@@ -15,21 +15,8 @@ Module modTextHandling
         TextOut(0) = ""
         If (Trim(TextIn) = "") Then Exit Sub
 
+        '--- turn CRLF and LF line ends into CR
         SS = TextIn.Replace(vbCrLf, vbCr).Replace(vbLf, vbCr)
-
-        '--- remove line feeds
-        i = 0
-        i = InStr(1, SS, vbLf, CompareMethod.Text)
-
-        While (i > 0)
-            St = Left(SS, (i - 1))
-            SE = Mid(SS, (i + 1))
-            SS = St + SE
-            If (SS = "") Then
-                Exit While
-            End If
-            i = InStr(1, SS, vbLf, CompareMethod.Text)
-        End While
 
         '--- replace tabs with spaces
         i = 0
