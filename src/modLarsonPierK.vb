@@ -7,8 +7,7 @@ Module modLarsonPierK
     Dim mNumCols As Integer = 6
     Dim LarsonK(mNumRows, mNumCols) As Object
     ''' <summary>
-    ''' This must run before GetLarsonK. Until then every cell is Nothing, no angle row matches, and
-    ''' the lookup reads row 0.
+    ''' Runs once at start-up (modStartUp), before any GetLarsonK.
     ''' </summary>
     Sub CreateLarsonKTable()
         ' set up attack angles in degree

@@ -13,6 +13,8 @@ Module modStartUp
 
         modKb.RunAtStartUp()
 
+        modLarsonPierK.CreateLarsonKTable()
+
         modWeir.Initialize()
 
         'Load the counties of Zallerel

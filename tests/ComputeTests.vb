@@ -78,6 +78,10 @@ Public Class ComputeTests
                                      Assert.Equal({"-1.0", "-1.1", "-1.1"}, RowTexts(t, 3))
                                      Assert.Equal({"0.1", "1.4", "2.2"}, RowTexts(t, 5))
                                      Assert.Equal({"6.5", "6.9", "7.3"}, RowTexts(t, 13))
+                                     ' Laursen at 10 degrees, Lp/Wp 20/2 = 10: K 1.9, so 1.485 * 1.9 * 2 * (y/2)^0.314
+                                     ' with y 7.40, 8.26, 8.95 ft at the piers gives 8.51, 8.81, 9.03.
+                                     Assert.Equal({"8.5", "8.8", "9.0"}, RowTexts(t, 12))
+                                     Assert.Equal(RowTexts(t, 12), RowTexts(t, 15))
                                  Next
                                  Assert.Equal(modScour.ScourDetailsDT.Columns.Count, frmScour1.dgScourDetails.Columns.Count)
                              End Sub)
