@@ -328,7 +328,7 @@ Module modFloodway
             TmpDCol.DataType = System.Type.GetType("System.String")
             TmpDCol.DefaultValue = ""
             FloodwayCalcsDataTable.Columns.Add(TmpDCol)
-        BindGridToTable(frmFloodway1.dgFloodwayCalcs, FloodwayCalcsDataTable)
+            BindGridToTable(frmFloodway1.dgFloodwayCalcs, FloodwayCalcsDataTable)
 
             ' change heading so header text is as desired and sort mode to NotSortable.
             frmFloodway1.dgFloodwayCalcs.Columns(j).SortMode = DataGridViewColumnSortMode.NotSortable
