@@ -36,6 +36,15 @@ Module TestSupport
         Next
     End Sub
 
+    ''' <summary>
+    ''' The runner unloads the test domain at the end, and an abort of the UI thread in the midst of
+    ''' an X call leaves the forms' finalizers hanging: the message loop is ended first.
+    ''' </summary>
+    Private Sub EndUiThread(ByVal sender As Object, ByVal e As EventArgs)
+        UiControl.Invoke(New Action(AddressOf Application.ExitThread))
+        UiThread.Join()
+    End Sub
+
     Public Sub OnUi(ByVal body As Action)
         If UiThread Is Nothing Then
             Dim ready As New ManualResetEvent(False)
@@ -46,6 +55,7 @@ Module TestSupport
                                       t.Interval = 50
                                       AddHandler t.Tick, AddressOf AnswerDialogs
                                       AddHandler Application.ThreadException, Sub(s, e) Shown.Add(e.Exception.ToString())
+                                      AddHandler AppDomain.CurrentDomain.DomainUnload, AddressOf EndUiThread
                                       t.Start()
                                       ready.Set()
                                       Application.Run()
