@@ -60,7 +60,7 @@ Public Class cBackWater
     Public Sub ResetClass()
         mNumBWs = 0
         ReDim mBackWater(mNumBWs)
-        ReDim mBackWater(mNumBWs)
+        ReDim mBackWaterOT(mNumBWs)
         WSCalcs = New cWSCalcs
         ValXSec = Nothing
         BridgeValley = Nothing
