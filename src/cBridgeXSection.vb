@@ -708,7 +708,7 @@ Public Class cBridgeXSection
         Dim lSec As Integer
         ElevFromStation = mRawData(0).dStation - 100.0#
         For lSec = 0 To mlNumSections
-            If dStation >= mRawData(lSec).dStation AndAlso dStation <= mRawData(lSec + 1).dStation Then
+            If dStation >= mRawData(lSec).dStation AndAlso dStation <= mRawData(lSec + 1).dStation AndAlso mRawData(lSec + 1).dStation > mRawData(lSec).dStation Then
                 dAlpha = (dStation - mRawData(lSec).dStation) / (mRawData(lSec + 1).dStation - mRawData(lSec).dStation)
                 ElevFromStation = mRawData(lSec).dElevation + dAlpha * (mRawData(lSec + 1).dElevation - mRawData(lSec).dElevation)
                 Exit For
