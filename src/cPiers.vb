@@ -232,6 +232,7 @@ Public Class cPiers
     Public Sub DeleteAPier(ByVal i As Integer)
         ' Out-of-range numbers are ignored. The slot is kept so other pier numbers do not shift.
         If (i < 1 Or i > mNumPiers) Then Exit Sub
+        If Not mPiers(i).bActive Then Exit Sub
         mNumActivePiers = mNumActivePiers - 1
         mPiers(i).bActive = False
     End Sub
@@ -434,7 +435,7 @@ Public Class cPiers
                 ' with 10 give weights 0.75 and 0.25.
                 dBetaFrac = dSumSubVolByCurve(lPierCurveNum) / mdApiers
 
-                dDelKp = GetDelKp(PierCurveNumber(lPierCurveNum), mdJ, mdM, dragcoef, demincoeff, IsError, ErrMsg)
+                dDelKp = GetDelKp(lPierCurveNum, mdJ, mdM, dragcoef, demincoeff, IsError, ErrMsg)
                 'determine Kp, the sum of dBetaFrac*demincoef
                 mdKp = mdKp + dDelKp * dBetaFrac
             End If
