@@ -191,6 +191,7 @@ Public Class cPlotOverbankRoadGradeProfile
 
         'print site id below title
 
+        printFont.Dispose()
         printFont = New Font("Times New Roman", 9)
         strl = SiteIDString()
         ' The site id starts one title width plus two digits to the right of the margin.
@@ -427,6 +428,9 @@ Public Class cPlotOverbankRoadGradeProfile
             PrintWSLine(ev)
         End If
 
+        myPen.Dispose()
+        AxisPen.Dispose()
+        printFont.Dispose()
     End Sub
     ''' <summary>
     ''' Uses the scale, offsets, mHeight and dLowValleyElev left in fields by pd_PrintPage. It must
