@@ -108,8 +108,8 @@ Public Class cPrtComments
             PrintDone = True
             Exit Sub
         End If
-        ' If ypos is already past pageend, nothing is drawn.
-        If ypos > pageend Then Exit Sub 'are there any that fit?
+        ' If the first line would pass pageend, nothing is drawn.
+        If ypos + lineshift > pageend Then Exit Sub 'are there any that fit?
         Dim i As Integer = 0
         Dim x As Single = 0.0
         Dim y As Single = 0.0
@@ -120,10 +120,10 @@ Public Class cPrtComments
             y += lineshift
             ev.Graphics.DrawString(printlines(i), PrintFont, Brushes.Black, x, y, sf)
             lastlineprinted = i
-            If lastlineprinted >= numprintlines Then PrintDone = True : Exit Sub
+            If lastlineprinted >= numprintlines Then PrintDone = True : ypos = y : Exit Sub
             ' Stops when the next line would pass pageend. lastlineprinted keeps the position,
             ' so the next page's call resumes at the following line.
-            If y + lineshift > pageend Then Exit Sub 'out of room on this page
+            If y + lineshift > pageend Then ypos = y : Exit Sub 'out of room on this page
         Next
         ypos = y
     End Sub
