@@ -120,6 +120,7 @@ Public Class cPrtSiteIDAddComments
             y += lineshift
             ev.Graphics.DrawString(printlines(i), PrintFont, Brushes.Black, x, y, sf)
             lastlineprinted = i
+            ypos = y
             If lastlineprinted >= numprintlines Then PrintDone = True : Exit Sub
             ' Stops when the next line would pass pageend. lastlineprinted keeps the position,
             ' so the next page's call resumes at the following line.
