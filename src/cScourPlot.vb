@@ -142,6 +142,7 @@ Public Class cScourPlot
         textWidth = ev.Graphics.MeasureString(textline & "  ", printFont).Width
         xtext = xPrintMargin
         ev.Graphics.DrawString(textline, printFont, Brushes.Black, xtext, spacing)
+        printFont.Dispose()
         ' From here on printFont stays 9-pt. PrintThePiers and FindPrintMarginsFromData measure
         ' with it, so they must run after this line.
         printFont = New Font("Times New Roman", 9)
@@ -402,7 +403,7 @@ Public Class cScourPlot
 
         ' Piers are drawn after the ground and deck, so their filled boxes cover the ground line
         ' where they overlap.
-        PrintThePiers(ev)
+        If bPlotPiers Then PrintThePiers(ev)
 
         'contraction scour line around the channel invert
         Dim dOffset As Double
@@ -542,6 +543,13 @@ Public Class cScourPlot
                 ev.Graphics.DrawString(textline, printFont, Brushes.Black, xPos, yPos)
             End If
         End If
+        pp.Dispose()
+        penRedBold.Dispose()
+        penGreenBold.Dispose()
+        penRedMedium.Dispose()
+        penBlueMedium.Dispose()
+        penBlackBold.Dispose()
+        printFont.Dispose()
 
     End Sub
     ''' <summary>
@@ -591,6 +599,7 @@ Public Class cScourPlot
         Dim penRedMedium As New Pen(Color.Red, 1)
         Dim penBlueMedium As New Pen(Color.Blue, 1)
         Dim penBlackBold As New Pen(Color.Black, 2)
+        Try
 
         Dim xtext As Single
         Dim ytext As Single
@@ -813,7 +822,7 @@ Public Class cScourPlot
             g.DrawLine(penGreenBold, xtext, mHeight - ytext, xt2, mHeight - yt2)
         End If
 
-        PlotThePiers()
+        If bPlotPiers Then PlotThePiers()
 
         'contraction scour line around the channel invert
         Dim dOffset As Double
@@ -941,7 +950,15 @@ Public Class cScourPlot
             End If
         End If
 
-        g.Dispose()
+        Finally
+            penBlackThin.Dispose()
+            penRedBold.Dispose()
+            penGreenBold.Dispose()
+            penRedMedium.Dispose()
+            penBlueMedium.Dispose()
+            penBlackBold.Dispose()
+            g.Dispose()
+        End Try
     End Sub
     ''' <summary>
     ''' Draws each active pier as a hatched box from the lower ground elevation at its two faces up
@@ -1046,6 +1063,8 @@ Public Class cScourPlot
             yPos = mHeight - yP1 - g.MeasureString(YLabel, PicBox.Font).Height / 2
             g.DrawString(YLabel, PicBox.Font, Brushes.Black, xPos, yPos)
         Next
+        myBrush.Dispose()
+        pp.Dispose()
 
     End Sub
     ''' <summary>
@@ -1142,6 +1161,8 @@ Public Class cScourPlot
             yPos = mHeight - yP1 - ev.Graphics.MeasureString(YLabel, printFont).Height / 2
             ev.Graphics.DrawString(YLabel, printFont, Brushes.Black, xPos, yPos)
         Next
+        myBrush.Dispose()
+        pp.Dispose()
 
     End Sub
     ''' <summary>
