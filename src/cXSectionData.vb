@@ -658,7 +658,7 @@ Public Class cXSectionData
                     sErrMsg = "The " & Chr(34) & "Right Overbank Station" & Chr(34) & " must be <= the maximum valley station."
                     Exit Sub
                 Else
-                    mbIsLOB = True
+                    mbIsROB = True
                 End If
             Else
                 sErrMsg = "The " & Chr(34) & "Right Overbank Station" & Chr(34) & " value can not be evaluated as a number. Please re-enter."
