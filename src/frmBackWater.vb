@@ -996,6 +996,7 @@ Label_Skip:
             ' not elsewhere.
             frmITest.WhichToCopyTo = CopyDesignQsTo.Backwater
             frmITest.ShowDialog()
+            frmITest.Dispose()
 
         End If
 
