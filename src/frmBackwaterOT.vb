@@ -1365,6 +1365,7 @@ Public Class frmBackwaterOT
         mfrmCopyDesignQsTo.Top = 100
         mfrmCopyDesignQsTo.WhichToCopyTo = CopyDesignQsTo.BackwaterOT
         mfrmCopyDesignQsTo.ShowDialog()
+        mfrmCopyDesignQsTo.Dispose()
 
     End Sub
     ''' <summary>
