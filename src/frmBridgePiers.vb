@@ -713,6 +713,12 @@ ERRORHANDLER:
 
         End With
 
+        pPenBlack.Dispose()
+        pPenBold.Dispose()
+        pPenBoldBlue.Dispose()
+        pPenRed.Dispose()
+        g.Dispose()
+
     End Sub
 
     Private Sub btnDeleteSelectedPiers_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDeleteSelectedPiers.Click
@@ -734,6 +740,7 @@ ERRORHANDLER:
     ''' </summary>
     Public Sub DoDrawPier()
         Dim sString As String
+        If cmboAngleOfAttack.SelectedIndex < 0 Then Exit Sub
         sString = cmboAngleOfAttack.Items(cmboAngleOfAttack.SelectedIndex)   'the user can not change the cell if teh value is not numeric. Trust da user
         If IsNumeric(sString) Then
             Dim iAAOA As Integer
