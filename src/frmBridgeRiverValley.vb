@@ -4,10 +4,11 @@ Public Class frmBridgeRiverValley
     Public ResizingForm As Boolean
 
     ''' <summary>
-    ''' Closing is cancelled and the form only hidden, so the same instance and its entered values
+    ''' A user close is cancelled and the form only hidden, so the same instance and its entered values
     ''' are reused on the next ShowTheForm.
     ''' </summary>
     Private Sub frmBridgeRiverValley_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        If e.CloseReason <> CloseReason.UserClosing Then Exit Sub
         e.Cancel = True
         Me.Hide()
     End Sub
