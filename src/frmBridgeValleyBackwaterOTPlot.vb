@@ -12,6 +12,7 @@ Public Class frmBridgeValleyBackwaterOTPlot
     End Sub
     Private Sub frmBridgeValleyBackwaterOTPlot_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Cancelling keeps this instance alive, so a later Show reuses it.
+        If e.CloseReason <> CloseReason.UserClosing Then Exit Sub
         e.Cancel = True
         Me.Hide()
     End Sub
