@@ -31,6 +31,7 @@ Public Class frmBridgeValleyBackwaterPlot
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         ' Turned off first so the tick fires only once per start.
         Timer1.Enabled = False
+        Panel1.Refresh()
         modBridgeValleyBackwaterPlot.PlotTheData()
     End Sub
     Private Sub frmBridgeValleyBackwaterPlot_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
