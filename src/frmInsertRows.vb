@@ -26,6 +26,16 @@ Public Class frmInsertRows
             Return False
         End If
 
+        If CDbl(Ans) <= 0 Then
+            MsgBox("The number of rows must be > 0.")
+            Return False
+        End If
+
+        If CDbl(Ans) > Integer.MaxValue Then
+            MsgBox("The value entered for the rows is too large.")
+            Return False
+        End If
+
         TempRows = 0
         ' CInt rounds fractional input to the nearest even integer, so 2.5 gives 2 and 0.4 gives
         ' 0, which the next check rejects.
