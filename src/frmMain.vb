@@ -97,12 +97,14 @@ Public Class frmMain
                 'Open the file
                 FileOpen(1, opf.FileName, OpenMode.Input)
                 'Read the header of the file
-                Input(1, FileHeader)
+                FileHeader = ""
+                If Not EOF(1) Then Input(1, FileHeader)
                 'Check for the header 'IDOTIOWABRIDGEHYDRAULICSSOFTWAREIDOT'
                 If InStr(1, FileHeader, "IDOTIOWABRIDGEHYDRAULICSSOFTWAREIDOT", CompareMethod.Text) > 0 Then
                     'We have the correct program file
                     'Get the units type for this file
-                    Input(1, FileHeader)
+                    FileHeader = ""
+                    If Not EOF(1) Then Input(1, FileHeader)
                     If InStr(1, FileHeader, "ENGLISHUNITS", CompareMethod.Text) > 0 Then
                         'File is using the same unit conversions as this program version
                         Me.Cursor = Cursors.WaitCursor
