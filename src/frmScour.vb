@@ -961,6 +961,7 @@ Public Class frmScour
         Dim frmPrintSelect As New frmScourPrintItemSelect
         frmPrintSelect.CalledFromNoOT = True
         frmPrintSelect.ShowDialog()
+        frmPrintSelect.Dispose()
     End Sub
 
     Private Sub btnScourPlot_Click(sender As Object, e As EventArgs) Handles btnScourPlot.Click
