@@ -5,10 +5,11 @@ Public Class frmScourOT
     End Sub
 
     ''' <summary>
-    ''' Every close request is cancelled and the form is only hidden. The same instance, with its
+    ''' A close request by the user is cancelled and the form is only hidden. The same instance, with its
     ''' grids and entries, comes back through ShowTheForm.
     ''' </summary>
     Private Sub frmScourOT_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+        If e.CloseReason <> CloseReason.UserClosing Then Exit Sub
         e.Cancel = True
         Me.Hide()
     End Sub
