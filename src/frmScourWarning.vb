@@ -9,7 +9,8 @@ Public Sub ShowTheForm()
     End Sub
 
     Private Sub frmScourWarning_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        ' The form is hidden rather than closed, so ShowTheForm can show this same instance again.
+        ' When the user closes it, the form is hidden rather than closed, so ShowTheForm can show this same instance again.
+        If e.CloseReason <> CloseReason.UserClosing Then Exit Sub
         e.Cancel = True
         Me.Hide()
     End Sub
