@@ -6,8 +6,9 @@ Public Class frmSiteIdentification
     End Sub
 
     Private Sub frmSiteIdentification_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        ' Every close is cancelled, whatever its reason, so the form and its entered values
+        ' A close by the user is cancelled so the form and its entered values
         ' survive until shown again.
+        If e.CloseReason <> CloseReason.UserClosing Then Exit Sub
         e.Cancel = True
         Me.Hide()
     End Sub
