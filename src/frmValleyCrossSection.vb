@@ -263,6 +263,7 @@ Public Class frmValleyCrossSection
         Dim frmInsertRows1 As New frmInsertRows
         frmInsertRows1.CalledFrom = 1
         frmInsertRows1.ShowDialog()
+        frmInsertRows1.Dispose()
 
     End Sub
 
