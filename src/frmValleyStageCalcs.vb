@@ -341,7 +341,7 @@ Public Class frmValleyStageCalcs
         Dim sStage As String = ""
         ' The cells are read by position: 0 Return Period, 1 Q, 2 Stage, 3 Depth. Reordering the
         ' table columns breaks this.
-        sStage = dRow.Cells.Item(2).Value.ToString.Trim
+        sStage = Convert.ToString(dRow.Cells.Item(2).Value).Trim
         ' Also rejects a blank stage.
         If (Not IsNumeric(sStage)) Then
             MessageBox.Show("You must select a row with a value for the Stage")
