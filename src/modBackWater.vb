@@ -270,27 +270,29 @@ Module modBackWater
     Public Sub AddResultCalcfromFileOpen(i As Integer, j As Integer, tmptext As String)
         'Lotus Title Block may not have all the results rows and columns, so add columns (and parameter/row already assigned) in column 0
         Dim newColumn As DataColumn
+        Dim k As Integer
 
-        ' Adds result columns until index j exists. Each new column is named "R" plus j. With
+        ' Adds result columns until index j exists. Each new column is named "R" plus its own index. With
         ' Parameter, R1 and R2 present (Count 3) and j = 3, one column "R3" is added at index 3,
         ' so the name matches the index.
         Do While j > BackwaterCalcsDT.Columns.Count - 1
+            k = BackwaterCalcsDT.Columns.Count
             newColumn = New DataColumn
             newColumn.AllowDBNull = True
-            newColumn.ColumnName = "R" + j.ToString()
-            newColumn.Caption = "R" + j.ToString()
+            newColumn.ColumnName = "R" + k.ToString()
+            newColumn.Caption = "R" + k.ToString()
             newColumn.DataType = Type.GetType("System.String")
             newColumn.DefaultValue = ""
             BackwaterCalcsDT.Columns.Add(newColumn)
             BindGridToTable(frmBackWater1.dgBackWaterCols, BackwaterCalcsDT)
 
             ' The grid column is styled by index straight after the table column is added, so this
-            ' relies on the grid already holding a bound column at index j. Header text is left
+            ' relies on the grid already holding a bound column at that index. Header text is left
             ' alone because the name and the caption are the same text.
-            frmBackWater1.dgBackWaterCols.Columns(j).SortMode = Windows.Forms.DataGridViewColumnSortMode.NotSortable
+            frmBackWater1.dgBackWaterCols.Columns(k).SortMode = Windows.Forms.DataGridViewColumnSortMode.NotSortable
             'This will get the alignment of the Q flow results columns to uniform, once all the columns are made they'll also need to have this performed to them
-            frmBackWater1.dgBackWaterCols.Columns(j).DefaultCellStyle.Alignment = Windows.Forms.DataGridViewContentAlignment.MiddleRight
-            frmBackWater1.dgBackWaterCols.Columns(j).HeaderCell.Style.Alignment = Windows.Forms.DataGridViewContentAlignment.MiddleRight
+            frmBackWater1.dgBackWaterCols.Columns(k).DefaultCellStyle.Alignment = Windows.Forms.DataGridViewContentAlignment.MiddleRight
+            frmBackWater1.dgBackWaterCols.Columns(k).HeaderCell.Style.Alignment = Windows.Forms.DataGridViewContentAlignment.MiddleRight
         Loop
 
         'Assign the value.
