@@ -272,7 +272,9 @@ Module modBridgeBackwaterPlot
             y0 = CSng((xdata.GetPointY(i) - dLowValleyElev - mYDatMin) * mYTwipsPerUnit + mYP(0))
             X1 = CSng((xdata.GetPointX(i + 1) - mXDatMin) * mXTwipsPerUnit + mXP(0))
             y1 = CSng((xdata.GetPointY(i + 1) - dLowValleyElev - mYDatMin) * mYTwipsPerUnit + mYP(0))
-            ev.Graphics.DrawLine(New System.Drawing.Pen(Color.Red, 2), X0, mHeight - y0, X1, mHeight - y1)
+            Using segPen As New System.Drawing.Pen(Color.Red, 2)
+                ev.Graphics.DrawLine(segPen, X0, mHeight - y0, X1, mHeight - y1)
+            End Using
         Next i
 
         'define plot begin and ending points
@@ -849,7 +851,9 @@ Module modBridgeBackwaterPlot
             Y01 = CSng((AWSLine.GetLinePoint(iWSLine, 2) - dLowValleyElev - mYDatMin) * mYTwipsPerUnit + mYP(0))
             X02 = CSng((AWSLine.GetLinePoint(iWSLine, 3) - mXDatMin) * mXTwipsPerUnit + mXP(0))
             Y02 = CSng((AWSLine.GetLinePoint(iWSLine, 4) - dLowValleyElev - mYDatMin) * mYTwipsPerUnit + mYP(0))
-            ev.Graphics.DrawLine(New System.Drawing.Pen(Color.Red, 2), X01, mHeight - Y01, X02, mHeight - Y02)
+            Using segPen As New System.Drawing.Pen(Color.Red, 2)
+                ev.Graphics.DrawLine(segPen, X01, mHeight - Y01, X02, mHeight - Y02)
+            End Using
         Next iWSLine
 
         'draw a text WS at the middle of the first line
@@ -874,7 +878,9 @@ Module modBridgeBackwaterPlot
             Y01 = CSng((AWSLine.GetLinePoint(iWSLine, 2) - dLowValleyElev - mYDatMin) * mYTwipsPerUnit + mYP(0))
             X02 = CSng((AWSLine.GetLinePoint(iWSLine, 3) - mXDatMin) * mXTwipsPerUnit + mXP(0))
             Y02 = CSng((AWSLine.GetLinePoint(iWSLine, 4) - dLowValleyElev - mYDatMin) * mYTwipsPerUnit + mYP(0))
-            ev.Graphics.DrawLine(New System.Drawing.Pen(Color.Blue, 2), X01, mHeight - Y01, X02, mHeight - Y02)
+            Using segPen As New System.Drawing.Pen(Color.Blue, 2)
+                ev.Graphics.DrawLine(segPen, X01, mHeight - Y01, X02, mHeight - Y02)
+            End Using
         Next iWSLine
 
         'draw a text WS at the middle of the first line
