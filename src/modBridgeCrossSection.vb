@@ -194,7 +194,7 @@ Module modBridgeCrossSection
         If tmp0.Trim = String.Empty Then Exit Sub
         tmp0 = tmp0.Trim
         Dim linesOfText(0) As String
-        linesOfText(0) = ""
+        linesOfText(0) = tmp0
         ' Lines are split on CR; CRLF and LF line ends were turned into CR above.
         If InStr(tmp0, vbCr) Then
             linesOfText = Split(tmp0, vbCr)
