@@ -47,6 +47,7 @@ Module modBridgeRiverSkewPlot
         Dim PenB As Pen = New Pen(Color.Black, 1)
         Dim PenBE As Pen = New Pen(Color.Blue, 2)  'the 2 is width of 2 pixels
         Dim PenRR As Pen = New Pen(Color.Red, 1)
+        Try
 
         'draw the flow arrows
         mystring = ""
@@ -191,7 +192,12 @@ Module modBridgeRiverSkewPlot
             Next i
         Next creload
         CNXSectionPoints = Nothing 'free the object
-        g.Dispose()
+        Finally
+            PenB.Dispose()
+            PenBE.Dispose()
+            PenRR.Dispose()
+            g.Dispose()
+        End Try
 
     End Sub
 
