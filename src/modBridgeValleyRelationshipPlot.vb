@@ -106,6 +106,7 @@ Module modBridgeValleyRelationshipPlot
         XAxisY = 0
         YAxisY = 0
         'draws the title
+        If printFont IsNot Nothing Then printFont.Dispose()
         printFont = New Font("Times New Roman", 10, FontStyle.Bold)
         stmp = ""
         stmp = "VALLEY - BRIDGE RELATIONSHIP "
@@ -113,6 +114,7 @@ Module modBridgeValleyRelationshipPlot
         XAxisY = ev.Graphics.MeasureString(stmp & "", printFont).Width
         xheader = xleftmargin
         ev.Graphics.DrawString(stmp, printFont, Brushes.Black, xheader, twoth_inch)
+        printFont.Dispose()
         printFont = New Font("Times New Roman", 9)
         stmp = SiteIDString()
         ' XAxisY holds the title's width here, so the site ID starts right after the title.
@@ -226,6 +228,12 @@ Module modBridgeValleyRelationshipPlot
         ' The valley is drawn first so the bridge section and deck line land on top of it.
         PrintValleyXSec(mcBridgeRiverValley.VXSection(), ev)
         PrintBridgeXSec(mcBridgeRiverValley.BXSection(), ev)
+        OBPen.Dispose()
+        VXSECPen.Dispose()
+        BXSECPen.Dispose()
+        BTMGRPen.Dispose()
+        BTMGRPAT.Dispose()
+        Pounds.Dispose()
 
     End Sub
 
@@ -582,20 +590,22 @@ Module modBridgeValleyRelationshipPlot
     Public Sub SendToPrinter(ByVal DoPreview As Boolean)
         Try
 
-            Dim pd As New System.Drawing.Printing.PrintDocument
-            'set printer
-            pd.PrinterSettings.PrinterName = SelectedPrinter
+            Using pd As New System.Drawing.Printing.PrintDocument
+                'set printer
+                pd.PrinterSettings.PrinterName = SelectedPrinter
 
-            AddHandler pd.PrintPage, AddressOf pd_PrintPage
-            pd.DefaultPageSettings.Landscape = True
+                AddHandler pd.PrintPage, AddressOf pd_PrintPage
+                pd.DefaultPageSettings.Landscape = True
 
-            If DoPreview Then
-                Dim printDlg As PrintPreviewDialog = New PrintPreviewDialog
-                printDlg.Document = pd
-                printDlg.ShowDialog()
-            Else
-                pd.Print()
-            End If
+                If DoPreview Then
+                    Using printDlg As PrintPreviewDialog = New PrintPreviewDialog
+                        printDlg.Document = pd
+                        printDlg.ShowDialog()
+                    End Using
+                Else
+                    pd.Print()
+                End If
+            End Using
 
         Catch ex As System.Exception
             MessageBox.Show(ex.Message)
@@ -646,6 +656,7 @@ Module modBridgeValleyRelationshipPlot
     ''' </summary>
     Public Sub PlotTheData()
         'Activate the graphics object for this form
+        If g IsNot Nothing Then g.Dispose()
         g = PicBox.CreateGraphics()
         Dim OBPen = New Pen(Color.Black, 1)
         Dim VXSECPen = New Pen(Color.Red, 2)
