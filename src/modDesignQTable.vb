@@ -159,7 +159,7 @@ Module modDesignQTable
                 If InStr(arrRows(i), ",") <> 0 Then
                     tmparr = arrRows(i).Split(","c)
                 Else
-                    tmparr = arrRows(i).Split()
+                    tmparr = arrRows(i).Split(New Char() {}, StringSplitOptions.RemoveEmptyEntries)
                 End If
 
                 NumCOlumns = tmparr.Length
