@@ -320,20 +320,21 @@ Module modFloodway
         While j > FloodwayCalcsDataTable.Columns.Count - 1
 
             ' Create additional columns
+            Dim k As Integer = FloodwayCalcsDataTable.Columns.Count
             Dim TmpDCol As DataColumn
             TmpDCol = New DataColumn
             TmpDCol.AllowDBNull = True
-            TmpDCol.ColumnName = "R" & j.ToString
-            TmpDCol.Caption = "R" & j.ToString
+            TmpDCol.ColumnName = "R" & k.ToString
+            TmpDCol.Caption = "R" & k.ToString
             TmpDCol.DataType = System.Type.GetType("System.String")
             TmpDCol.DefaultValue = ""
             FloodwayCalcsDataTable.Columns.Add(TmpDCol)
             BindGridToTable(frmFloodway1.dgFloodwayCalcs, FloodwayCalcsDataTable)
 
             ' change heading so header text is as desired and sort mode to NotSortable.
-            frmFloodway1.dgFloodwayCalcs.Columns(j).SortMode = DataGridViewColumnSortMode.NotSortable
-            frmFloodway1.dgFloodwayCalcs.Columns(j).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-            frmFloodway1.dgFloodwayCalcs.Columns(j).HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
+            frmFloodway1.dgFloodwayCalcs.Columns(k).SortMode = DataGridViewColumnSortMode.NotSortable
+            frmFloodway1.dgFloodwayCalcs.Columns(k).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+            frmFloodway1.dgFloodwayCalcs.Columns(k).HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
 
         End While
         FloodwayCalcsDataTable.Rows(i).Item(j) = tmptext.Trim
