@@ -202,6 +202,8 @@ Module modIBCKs
 
         If M > 1 Then
             MuseF = 1
+        ElseIf M < 0.3 Then
+            MuseF = 0.3
         Else
             MuseF = M
         End If
