@@ -49,9 +49,9 @@ Module modMath
         '    pivotal information is pc().
         For j = 2 To n
             pj = j - 1
-            temp = a(j - 1, j - 1)
+            temp = Math.Abs(a(j - 1, j - 1))
             For i = j To n
-                scalar = a(i, j - 1)
+                scalar = Math.Abs(a(i, j - 1))
                 If (scalar > temp) Then
                     temp = scalar
                     pj = i
