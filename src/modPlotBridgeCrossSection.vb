@@ -135,6 +135,7 @@ Module modPlotBridgeCrossSection
         LargeFontWd = ev.Graphics.MeasureString(mmess & "00", font).Width
         BuffXS = LeftMargin
         ev.Graphics.DrawString(mmess, font, Brushes.Black, BuffXS, SmallBuff)
+        font.Dispose()
         font = New Font("Times New Roman", 9)
         mmess = SiteIDString()
         BuffXS = LeftMargin + LargeFontWd
@@ -229,14 +230,16 @@ Module modPlotBridgeCrossSection
         ev.Graphics.DrawLine(pen, mXP(0), mHeight - mYP(0), mXP(0), mHeight - mYP(10))
         ev.Graphics.DrawLine(pen, mXP(10), mHeight - mYP(0), mXP(10), mHeight - mYP(10))
         'now plot the x-section top elevations
-        For i = 1 To mNumSegments - 1
-            XA = CSng(((xdata.GetPointX(i) - mXDatMin) * mXTwipsPerUnit) + mXP(0))
-            ' Elevation minus dLowValleyElev is depth, so the lowest ground point sits at depth 0.
-            YA = CSng(((xdata.GetPointY(i) - dLowValleyElev - mYDatMin) * mYTwipsPerUnit + mYP(0)))
-            XB = CSng(((xdata.GetPointX(i + 1) - mXDatMin) * mXTwipsPerUnit) + mXP(0))
-            YB = CSng(((xdata.GetPointY(i + 1) - dLowValleyElev - mYDatMin) * mYTwipsPerUnit + mYP(0)))
-            ev.Graphics.DrawLine(New Pen(Color.Red, 2), XA, mHeight - YA, XB, mHeight - YB)
-        Next i
+        Using segPen As New Pen(Color.Red, 2)
+            For i = 1 To mNumSegments - 1
+                XA = CSng(((xdata.GetPointX(i) - mXDatMin) * mXTwipsPerUnit) + mXP(0))
+                ' Elevation minus dLowValleyElev is depth, so the lowest ground point sits at depth 0.
+                YA = CSng(((xdata.GetPointY(i) - dLowValleyElev - mYDatMin) * mYTwipsPerUnit + mYP(0)))
+                XB = CSng(((xdata.GetPointX(i + 1) - mXDatMin) * mXTwipsPerUnit) + mXP(0))
+                YB = CSng(((xdata.GetPointY(i + 1) - dLowValleyElev - mYDatMin) * mYTwipsPerUnit + mYP(0)))
+                ev.Graphics.DrawLine(segPen, XA, mHeight - YA, XB, mHeight - YB)
+            Next i
+        End Using
         'now do the X-axis values
         XStepModel = CSng((mXP(10) - mXP(0)) / lNumXGridLines)
         XStep = CSng((mXDatMax - mXDatMin) / lNumXGridLines)
@@ -338,7 +341,12 @@ Module modPlotBridgeCrossSection
             ev.Graphics.DrawLine(New Pen(Color.Green, 2), XA, mHeight - YA, XB, mHeight - YB)
         End If
         ' Without piers the page is complete here.
-        If (Not PlotPiers) Then Exit Sub
+        If (Not PlotPiers) Then
+            pen.Dispose()
+            penS.Dispose()
+            font.Dispose()
+            Exit Sub
+        End If
         ' PLOT THE PIER ELEVATIONS
         telev = 0
         ttopelev = 0
@@ -374,6 +382,10 @@ Module modPlotBridgeCrossSection
             ev.Graphics.FillRectangle(hbr, rrect)
             ev.Graphics.DrawRectangle(pen, rrect)
         Next i
+        hbr.Dispose()
+        pen.Dispose()
+        penS.Dispose()
+        font.Dispose()
     End Sub
 
     ''' <summary>
