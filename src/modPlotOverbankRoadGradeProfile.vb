@@ -98,9 +98,11 @@ Module modPlotOverbankRoadGradeProfile
                 Dim prvw As New PrintPreviewDialog
                 prvw.Document = pr
                 prvw.ShowDialog()
+                prvw.Dispose()
             Else
                 pr.Print()
             End If
+            pr.Dispose()
 
 
         Catch ex As Exception
@@ -196,6 +198,7 @@ Module modPlotOverbankRoadGradeProfile
         NewLine = leftmargin
         ev.Graphics.DrawString(sOutstr, printFont, Brushes.Black, NewLine, R)
 
+        printFont.Dispose()
         printFont = New Font("Times New Roman", 9)
 
         sOutstr = SiteIDString()
@@ -437,6 +440,9 @@ Module modPlotOverbankRoadGradeProfile
             ' after that assignment.
             PrintWSLine(ev)
         End If
+        penBlack.Dispose()
+        penRed.Dispose()
+        printFont.Dispose()
 		
     End Sub
 
@@ -751,6 +757,9 @@ Module modPlotOverbankRoadGradeProfile
         End If
 		
         g.Dispose()
+        penBlack.Dispose()
+        penRed.Dispose()
+        penGreen.Dispose()
 		
     End Sub
 
