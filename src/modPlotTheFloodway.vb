@@ -69,18 +69,20 @@ Module modPlotTheFloodway
     ''' </summary>
     Public Sub SendToPrinter(ByVal DoPreview As Boolean)
         Try
-            Dim Document As New PrintDocument
+            Using Document As New PrintDocument
             Document.PrinterSettings.PrinterName = SelectedPrinter
             ' PrintPage is raised during Print or ShowDialog, so the handler and page settings
             ' must be in place before either call.
             AddHandler Document.PrintPage, AddressOf pd_PrintPage
             Document.DefaultPageSettings.Landscape = True
             If DoPreview Then
-                Dim dlgPP As New PrintPreviewDialog
+                Using dlgPP As New PrintPreviewDialog
                 dlgPP.Document = Document
                 dlgPP.ShowDialog()
+                End Using
             Else : Document.Print()
             End If
+            End Using
         Catch Excep As Exception
             MessageBox.Show(Excep.Message)
         End Try
@@ -126,6 +128,9 @@ Module modPlotTheFloodway
         headerIndent = 0
         PenNormal = New Pen(Drawing.Color.Black, 1)
         PenThick = New Pen(Drawing.Color.Black, 2)
+        Dim PenRed As New Pen(Drawing.Color.Red, 2)
+        Dim PenBlue As New Pen(Drawing.Color.Blue, 2)
+        Dim PenGreen As New Pen(Drawing.Color.Green, 2)
         headerLength = 0
         stringHeight = 0
 
@@ -139,6 +144,7 @@ Module modPlotTheFloodway
         ev.Graphics.DrawString(header1, font10, System.Drawing.Brushes.Black, headerIndent, volCurrentY, StringFormat.GenericTypographic)
 
         ' From here on, font10 actually holds a 9 pt font, and all later page text uses it.
+        font10.Dispose()
         font10 = New Font("Times New Roman", 9)
         header1 = SiteIDString()
         headerIndent = volMargineLeft + headerLength
@@ -260,7 +266,7 @@ Module modPlotTheFloodway
             sngY1 = (CXSection.GetPointY(lIndex) - mcValleyXSec.Ymin - mYDatMin) * mYTwipsPerUnit + mYP(0)
             sngX2 = (CXSection.GetPointX(lIndex + 1) - mXDatMin) * mXTwipsPerUnit + mXP(0)
             sngY2 = (CXSection.GetPointY(lIndex + 1) - mcValleyXSec.Ymin - mYDatMin) * mYTwipsPerUnit + mYP(0)
-            ev.Graphics.DrawLine(New Pen(Drawing.Color.Red, 2), sngX1, mHeight - sngY1, sngX2, mHeight - sngY2)
+            ev.Graphics.DrawLine(PenRed, sngX1, mHeight - sngY1, sngX2, mHeight - sngY2)
         Next lIndex
 
         ' Each grid loop starts one step before the axis and adds the step first, so pass 0 falls
@@ -322,7 +328,7 @@ Module modPlotTheFloodway
 
             sngY1 = sngY1 + sngThetaRad
             sngX = sngX1
-            sngY = mHeight - (sngY1 + ev.Graphics.MeasureString(oText, font10).Width / 2)
+            sngY = mHeight - (sngY1 + ev.Graphics.MeasureString(oText, font10).Height / 2)
             ev.Graphics.DrawString(oText, font10, _
                     System.Drawing.Brushes.Black, sngX, sngY)
         Next lIndex
@@ -396,7 +402,7 @@ Module modPlotTheFloodway
             sngY1 = (cWSLine.GetLinePoint(lIndex, 2) - dLowValleyElev - mYDatMin) * mYTwipsPerUnit + mYP(0)
             sngX2 = (cWSLine.GetLinePoint(lIndex, 3) - mXDatMin) * mXTwipsPerUnit + mXP(0)
             sngY2 = (cWSLine.GetLinePoint(lIndex, 4) - dLowValleyElev - mYDatMin) * mYTwipsPerUnit + mYP(0)
-            ev.Graphics.DrawLine(New Pen(Drawing.Color.Blue, 2), sngX1, mHeight - sngY1, sngX2, mHeight - sngY2)
+            ev.Graphics.DrawLine(PenBlue, sngX1, mHeight - sngY1, sngX2, mHeight - sngY2)
         Next lIndex
 
         ' With no wetted span there is no line to read, so the natural stage label is skipped.
@@ -430,7 +436,7 @@ Module modPlotTheFloodway
         sngY1 = (sngEncroachElev - dLowValleyElev - mYDatMin) * mYTwipsPerUnit + mYP(0)
         sngX2 = (RightEncroachmentStation - mXDatMin) * mXTwipsPerUnit + mXP(0)
         sngY2 = (sngRightEncroachElev - dLowValleyElev - mYDatMin) * mYTwipsPerUnit + mYP(0)
-        ev.Graphics.DrawLine(New Pen(Drawing.Color.Red, 2), sngX1, mHeight - sngY1, sngX2, mHeight - sngY2)
+        ev.Graphics.DrawLine(PenRed, sngX1, mHeight - sngY1, sngX2, mHeight - sngY2)
 
         oText = "W.S. Rise = " & FormatNumber(mFloodway.FW_WSRise(1), 2, TriState.True, TriState.False, TriState.True) & ", Encroached Stage = " & FormatNumber(mFloodway.FW_ValleyStageP1(1), 2, TriState.True, TriState.False, TriState.True)
         sngX = (sngX1 + sngX2) / 2 - ev.Graphics.MeasureString(oText, font10).Width / 2
@@ -441,7 +447,7 @@ Module modPlotTheFloodway
         'Plot unencroached limits of left floodway
         LeftEncroachmentStation = mFloodway.FW_LeftEncroachmentStation(1) : sngEncroachElev = mFloodway.ValleyXSection.BottomElevFromStation(LeftEncroachmentStation) : RightEncroachmentStation = mFloodway.FW_LeftEncroachmentStation(1) : sngRightEncroachElev = mFloodway.FW_ValleyStageP1(1) + 1
         sngX1 = (LeftEncroachmentStation - mXDatMin) * mXTwipsPerUnit + mXP(0) : sngY1 = (sngEncroachElev - dLowValleyElev - mYDatMin) * mYTwipsPerUnit + mYP(0) : sngX2 = (RightEncroachmentStation - mXDatMin) * mXTwipsPerUnit + mXP(0) : sngY2 = (sngRightEncroachElev - dLowValleyElev - mYDatMin) * mYTwipsPerUnit + mYP(0)
-        ev.Graphics.DrawLine(New Pen(Drawing.Color.Green, 2), sngX1, mHeight - sngY1, sngX2, mHeight - sngY2)
+        ev.Graphics.DrawLine(PenGreen, sngX1, mHeight - sngY1, sngX2, mHeight - sngY2)
         oText = FormatNumber(mFloodway.FW_LeftEncroachmentStation(1), 1, TriState.True, TriState.False, TriState.True)
         ' The station value is printed centred just above the top of the vertical limit line.
         sngY2 = mHeight - sngY2 - ev.Graphics.MeasureString(oText, font10).Height
@@ -454,7 +460,7 @@ Module modPlotTheFloodway
         'Plot unencroached limits of right floodway
         LeftEncroachmentStation = mFloodway.FW_RightEncroachmentStation(1) : sngEncroachElev = mFloodway.ValleyXSection.BottomElevFromStation(LeftEncroachmentStation) : RightEncroachmentStation = mFloodway.FW_RightEncroachmentStation(1) : sngRightEncroachElev = mFloodway.FW_ValleyStageP1(1) + 1
         sngX1 = (LeftEncroachmentStation - mXDatMin) * mXTwipsPerUnit + mXP(0) : sngY1 = (sngEncroachElev - dLowValleyElev - mYDatMin) * mYTwipsPerUnit + mYP(0) : sngX2 = (RightEncroachmentStation - mXDatMin) * mXTwipsPerUnit + mXP(0) : sngY2 = (sngRightEncroachElev - dLowValleyElev - mYDatMin) * mYTwipsPerUnit + mYP(0)
-        ev.Graphics.DrawLine(New Pen(Drawing.Color.Green, 2), sngX1, mHeight - sngY1, sngX2, mHeight - sngY2)
+        ev.Graphics.DrawLine(PenGreen, sngX1, mHeight - sngY1, sngX2, mHeight - sngY2)
         oText = FormatNumber(mFloodway.FW_RightEncroachmentStation(1), 1, TriState.True, TriState.False, TriState.True)
         sngY2 = mHeight - sngY2 - ev.Graphics.MeasureString(oText, font10).Height
         sngX1 = sngX1 - ev.Graphics.MeasureString(oText, font10).Width / 2
@@ -462,6 +468,13 @@ Module modPlotTheFloodway
         sngY = sngY2
         ev.Graphics.DrawString(oText, font10, _
                 System.Drawing.Brushes.Black, sngX, sngY)
+
+        PenNormal.Dispose()
+        PenThick.Dispose()
+        PenRed.Dispose()
+        PenBlue.Dispose()
+        PenGreen.Dispose()
+        font10.Dispose()
 
     End Sub
 
@@ -641,7 +654,7 @@ Module modPlotTheFloodway
 
             sngY1 = sngY1 + sngThetaVert
             sngX = sngX1
-            sngY = mHeight - (sngY1 + g.MeasureString(oText, PicBox.Font).Width / 2)
+            sngY = mHeight - (sngY1 + g.MeasureString(oText, PicBox.Font).Height / 2)
             g.DrawString(oText, PicBox.Font, System.Drawing.Brushes.Black, sngX, sngY)
         Next lIndex
 
@@ -793,7 +806,11 @@ Module modPlotTheFloodway
         sngY = sngY2
         g.DrawString(oText, PicBox.Font, System.Drawing.Brushes.Black, sngX, sngY)
 
-        ' Only the Graphics object from CreateGraphics is released here.
+        ' The pens and the Graphics object from CreateGraphics are released here.
+        PenNormal.Dispose()
+        PenRed.Dispose()
+        penBlue.Dispose()
+        penGreen.Dispose()
         g.Dispose()
 
     End Sub
