@@ -495,6 +495,11 @@ Module modPlotValleyCrossSection
             pointXY.Y = CInt(mHeight - YCoord1)
             g.DrawString(StrYNum, PicBox.Font, Brushes.Blue, pointXY)
 
+            LinePen.Dispose()
+            pn2.Dispose()
+            OBLinepen.Dispose()
+            pengrid.Dispose()
+
             ' The Graphics from CreateGraphics must be disposed here because nothing else releases
             ' it.
             g.Dispose()
@@ -801,6 +806,7 @@ Module modPlotValleyCrossSection
             Xtitleheight = AuxSize.Height
             YCoord1 = mYP(0) - 0.5 * Xtitleheight + 0.25 * Xtitleheight
             ShortTickvid = xstep / 10
+            Dim TickPen As New Pen(Color.Black, 0.5)
 
             For iPoint = 0 To XOD
                 XCoord1 = XCoord1 + xstep
@@ -814,15 +820,16 @@ Module modPlotValleyCrossSection
                         XCoord2 = XCoord1 + Delta * ShortTickvid
                         VshortTick = mYP(0) - 0.2 * Xtitleheight
                         HshortTick = mYP(0) + 0.2 * Xtitleheight
-                        evPrinter.Graphics.DrawLine(New Pen(Color.Black, 0.5), XCoord2, mHeight - VshortTick, XCoord2, mHeight - HshortTick)
+                        evPrinter.Graphics.DrawLine(TickPen, XCoord2, mHeight - VshortTick, XCoord2, mHeight - HshortTick)
 
                         VshortTick = mYP(YOD) - 0.2 * Xtitleheight
                         HshortTick = mYP(YOD) + 0.2 * Xtitleheight
-                        evPrinter.Graphics.DrawLine(New Pen(Color.Black, 0.5), XCoord2, mHeight - VshortTick, XCoord2, mHeight - HshortTick)
+                        evPrinter.Graphics.DrawLine(TickPen, XCoord2, mHeight - VshortTick, XCoord2, mHeight - HshortTick)
 
                     Next Delta
                 End If
             Next iPoint
+            TickPen.Dispose()
 
             'plot the y-axis data
             StrYNum = ""
@@ -953,6 +960,7 @@ Module modPlotValleyCrossSection
         Public Sub InitializeForPrinting()
 
             ' Sets the font used by every measurement and string on the printed page.
+            If printFont IsNot Nothing Then printFont.Dispose()
             printFont = New Font("Times New Roman", 9)
 
             Dim XLineHeight As Single
