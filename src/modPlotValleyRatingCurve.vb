@@ -67,7 +67,7 @@ Public Sub PlotRatingCurveOnPictureBox()
         'check that stuff is loaded
         mNumPoints = mXRateCurve.NumPlotPoints
         ' PlotQ and PlotDepth are read from index 1 through mNumPoints.
-        If mNumPoints < 1 Then MessageBox.Show("No data points to plot.") : Exit Sub
+        If mNumPoints < 1 Then MessageBox.Show("No data points to plot.") : mGraph.Dispose() : Blackpen.Dispose() : Redpen.Dispose() : Exit Sub
         'find max/min
         SetPlottingRange(mXRateCurve.PlotQ(1), (mXRateCurve.PlotQ(mNumPoints)), MinX, MaxX, XTcksMjr, QDigits)
         SetPlottingRange((mXRateCurve.PlotDepth(1)), (mXRateCurve.PlotDepth(mNumPoints)), MinY, MaxY, YTcksMjr, DepthDigits)
@@ -78,8 +78,8 @@ Public Sub PlotRatingCurveOnPictureBox()
         mXDatMax = MaxX
         mYDatMax = MaxY
         ' A zero span would divide by zero in the pixels-per-unit step, so nothing is drawn.
-        If ((mXDatMax - mXDatMin) <= 0) Then Exit Sub         'check that plot area is good
-        If ((mYDatMax - mYDatMin) <= 0) Then Exit Sub
+        If ((mXDatMax - mXDatMin) <= 0) Then mGraph.Dispose() : Blackpen.Dispose() : Redpen.Dispose() : Exit Sub         'check that plot area is good
+        If ((mYDatMax - mYDatMin) <= 0) Then mGraph.Dispose() : Blackpen.Dispose() : Redpen.Dispose() : Exit Sub
         mWidth = PicBox.Width
         mHeight = PicBox.Height
         ' find the screen coordinates for the plot
@@ -319,6 +319,8 @@ Public Sub PlotRatingCurveOnPictureBox()
         Y1 = mHeight - SSng
         mGraph.DrawString(TText, PicBox.Font, Brushes.Blue, MgnSng, Y1)
         mGraph.Dispose()        'release the graphics object
+        Blackpen.Dispose()
+        Redpen.Dispose()
 
     End Sub
 
