@@ -53,9 +53,11 @@ Module modPlotValleyStageCalc
                 Dim printP As New PrintPreviewDialog
                 printP.Document = printD
                 printP.ShowDialog()
+                printP.Dispose()
             Else
                 printD.Print()
             End If
+            printD.Dispose()
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
@@ -219,6 +221,7 @@ Module modPlotValleyStageCalc
         With mcValleyXSec
             mNumSegments = .NumDataPoints - 1
             '
+            Dim SegPen As New Pen(Color.Red, 2)
             For k = 1 To mNumSegments - 1
                 XI = (.GetPointX(k) - mXDatMin) * mXTwipsPerUnit + mXP(0)
                 ' Subtracting Ymin converts the elevation to depth above the lowest point before
@@ -226,8 +229,9 @@ Module modPlotValleyStageCalc
                 YI = (.GetPointY(k) - mcValleyXSec.Ymin - mYDatMin) * mYTwipsPerUnit + mYP(0)
                 XILast = (.GetPointX(k + 1) - mXDatMin) * mXTwipsPerUnit + mXP(0)
                 YILast = (.GetPointY(k + 1) - mcValleyXSec.Ymin - mYDatMin) * mYTwipsPerUnit + mYP(0)
-                ev.Graphics.DrawLine(New Pen(Color.Red, 2), XI, mHeight - YI, XILast, mHeight - YILast)
+                ev.Graphics.DrawLine(SegPen, XI, mHeight - YI, XILast, mHeight - YILast)
             Next k
+            SegPen.Dispose()
             '
             DXPixels = (mXP(10) - mXP(0)) / lNumXGridLines
             DXDat = (mXDatMax - mXDatMin) / lNumXGridLines
@@ -295,7 +299,7 @@ Module modPlotValleyStageCalc
                 NumText = FormatNumber(YTickValue, lNumYLabelDigits, TriState.True, TriState.False, TriState.True)
                 YI = YI + DYPixels
                 XPlot = XText
-                YPlot = mHeight - (YI + ev.Graphics.MeasureString(NumText, Font).Width / 2)
+                YPlot = mHeight - (YI + ev.Graphics.MeasureString(NumText, Font).Height / 2)
                 ev.Graphics.DrawString(NumText, Font, Brushes.Black, XPlot, YPlot)
             Next k
             '
@@ -545,7 +549,7 @@ Module modPlotValleyStageCalc
                 NumText = FormatNumber(YTickValue, lNumYLabelDigits, TriState.True, TriState.False, TriState.True)
                 YI = YI + DYPixels
                 XPlot = XText
-                YPlot = mHeight - (YI + G.MeasureString(NumText, PicBox.Font).Width / 2)
+                YPlot = mHeight - (YI + G.MeasureString(NumText, PicBox.Font).Height / 2)
                 G.DrawString(NumText, PicBox.Font, Brushes.Black, XPlot, YPlot)
             Next k
             '
