@@ -177,6 +177,9 @@ Module modPrintBackWaterResultsNoOT
 
         Next
 
+        dBlackPen.Dispose()
+        sf.Dispose()
+        pf.Dispose()
 
     End Sub
 
