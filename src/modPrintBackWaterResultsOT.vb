@@ -180,6 +180,10 @@ Module modPrintBackWaterResultsOT
 
         Next
 
+        pf.Dispose()
+        sf.Dispose()
+        dBlackPen.Dispose()
+
 
     End Sub
 
