@@ -50,6 +50,8 @@ Module modPrintBridgeCrossSectionData
                 Dim pd_preview As New PrintPreviewDialog()
                 pd_preview.Document = pd
                 pd_preview.ShowDialog()
+                pd_preview.Dispose()
+                pd.Dispose()
 
             Else
                 pd.Print()
@@ -242,7 +244,7 @@ Module modPrintBridgeCrossSectionData
         topline(6) = "   Over: " & frmSiteIdentification1.txtOver.Text.Trim
 
         nextPos = xpos
-        maxPos = ev.MarginBounds.Right - ev.MarginBounds.Left
+        maxPos = ev.MarginBounds.Right
         i = 0
         ' Fields are placed side by side and wrapped to a new line when the next one would pass
         ' maxPos. The nextPos > xpos test lets a field wider than the limit print alone on its
@@ -416,6 +418,8 @@ Module modPrintBridgeCrossSectionData
             ev.Graphics.DrawLine(MyPen, p1, p2)
         Next
 
+        TextFont.Dispose()
+        MyPen.Dispose()
     End Sub
 
     ''' <summary>
