@@ -42,6 +42,7 @@ Module modPrintDesignQTable
             pd.PrinterSettings.PrinterName = SelectedPrinter
 
             ' Add event handlers
+            AddHandler pd.BeginPrint, AddressOf pd_BeginPrint
             AddHandler pd.PrintPage, AddressOf pd_PrintPage
 
             ' Preview the report on the screen first
@@ -58,6 +59,12 @@ Module modPrintDesignQTable
             MessageBox.Show(ex.Message)
         End Try
 
+    End Sub
+
+    Private Sub pd_BeginPrint(ByVal sender As Object, ByVal ev As PrintEventArgs)
+        FirstPage = True
+        lastlineprinted = 1
+        PrintDesignQTableDone = False
     End Sub
 
     Private Sub pd_PrintPage(ByVal sender As Object, ByVal ev As PrintPageEventArgs)
@@ -207,7 +214,9 @@ Module modPrintDesignQTable
             ev.Graphics.DrawLine(MyPen, p1, p2)
         Next
 
-
+        TextFont.Dispose()
+        MyPen.Dispose()
+        drawformat.Dispose()
     End Sub
 
     Public Sub PrintMainTitle(ByRef ypos As Single, ByVal ev As PrintPageEventArgs)
