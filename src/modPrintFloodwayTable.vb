@@ -24,6 +24,7 @@ Module modPrintFloodwayTable
             pd.DefaultPageSettings.Landscape = True
             ' AddHandler the delegate to the event
             AddHandler pd.PrintPage, AddressOf pd_PrintPage
+            AddHandler pd.BeginPrint, AddressOf pd_BeginPrint
 
 
             '.Print calls the OnPrintPage event.This is the event where the drawing code goes.
@@ -33,13 +34,21 @@ Module modPrintFloodwayTable
                 ppvw.Document = pd
 
                 ppvw.ShowDialog()
+                ppvw.Dispose()
             Else
                 pd.Print()
             End If
+            pd.Dispose()
         Catch ex As Exception
             ' Errors raised while setting up or printing are shown to the user and not rethrown.
             MessageBox.Show(ex.Message)
         End Try
+    End Sub
+
+
+    Private Sub pd_BeginPrint(ByVal sender As Object, ByVal ev As PrintEventArgs)
+        FirstPage = True
+        lastlineprinted = -1
     End Sub
 
 
@@ -59,8 +68,8 @@ Module modPrintFloodwayTable
         ' reuse the module-level AllLines and xcol.
         If (FirstPage) Then
             PrintMainTitle(ypostitle, ev)
-            ' GetColumnSpacing needs at least one line here, since the first line sets the column
-            ' count.
+            ' GetColumnSpacing takes the column count from the first line; with no lines there are
+            ' no columns.
             GetTableLines(AllLines)
             GetColumnSpacing(xcol, AllLines, ev)
         End If
@@ -173,6 +182,8 @@ Module modPrintFloodwayTable
             p1.X = XCol(I) : p1.Y = ypos
             ev.Graphics.DrawLine(P, p0, p1)
         Next I
+        P.Dispose()
+        drawFont.Dispose()
     End Sub
 #End Region
 
@@ -275,7 +286,7 @@ Module modPrintFloodwayTable
         Dim xpos As Single
 
         Dim nlines As Integer = AllLines.Count - 1 ' 0 based.
-        Dim ncolumns As Integer = AllLines.Item(0).ALine.Count - 1 ' 0 based
+        Dim ncolumns As Integer = If(AllLines.Count > 0, AllLines.Item(0).ALine.Count - 1, -1) ' 0 based
 
         ReDim XCol(ncolumns + 1)
 
