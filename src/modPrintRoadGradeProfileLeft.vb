@@ -24,6 +24,7 @@ Module modPrintRoadGradeProfileLeft
             pd.DefaultPageSettings.Landscape = False
             ' AddHandler the delegate to the event
             AddHandler pd.PrintPage, AddressOf pd_PrintPage
+            AddHandler pd.BeginPrint, AddressOf pd_BeginPrint
 
 
             '.Print calls the OnPrintPage event.This is the event where the drawing code goes.
@@ -33,12 +34,20 @@ Module modPrintRoadGradeProfileLeft
                 ppvw.Document = pd
 
                 ppvw.ShowDialog()
+                ppvw.Dispose()
             Else
                 pd.Print()
             End If
+            pd.Dispose()
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
+    End Sub
+
+
+    Private Sub pd_BeginPrint(ByVal sender As Object, ByVal e As PrintEventArgs)
+        FirstPage = True
+        lastlineprinted = -1
     End Sub
 
 
@@ -138,7 +147,7 @@ Module modPrintRoadGradeProfileLeft
         saVal(5) = String.Concat("   By: ", frmSiteIdentification1.txtDesignedBy.Text.Trim)
         saVal(6) = String.Concat("   Over: ", frmSiteIdentification1.txtOver.Text.Trim)
         xpos = LeftMargin
-        RightMargin = ev.MarginBounds.Right - ev.MarginBounds.Left
+        RightMargin = ev.MarginBounds.Right
         I = 0
         Do
             textwidth = ev.Graphics.MeasureString(saVal(I), drawFont).Width
@@ -365,6 +374,8 @@ Module modPrintRoadGradeProfileLeft
             p1.X = XCol(I) : p1.Y = ypos
             ev.Graphics.DrawLine(P, p0, p1)
         Next I
+        drawFont.Dispose()
+        P.Dispose()
     End Sub
 
 End Module
