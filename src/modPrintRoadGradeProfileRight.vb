@@ -14,16 +14,23 @@ Module modPrintRoadGradeProfileRight
             pd.PrinterSettings.PrinterName = modPrinters.SelectedPrinter
             pd.DefaultPageSettings.Landscape = False
             AddHandler pd.PrintPage, AddressOf pd_PrintPage
+            AddHandler pd.BeginPrint, AddressOf pd_BeginPrint
             If DoPreview Then
                 Dim pdprev As New PrintPreviewDialog
                 pdprev.Document = pd
                 pdprev.ShowDialog()
+                pdprev.Dispose()
             Else
                 pd.Print()
             End If
+            pd.Dispose()
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
+    End Sub
+    Private Sub pd_BeginPrint(ByVal sender As Object, ByVal ev As PrintEventArgs)
+        FirstPage = True
+        lastlineprinted = -1
     End Sub
     Private Sub pd_PrintPage(ByVal sender As Object, ByVal ev As PrintPageEventArgs)
         Dim lncnt As Integer
@@ -105,7 +112,7 @@ Module modPrintRoadGradeProfileRight
         totstr(6) = "   Over: " & frmSiteIdentification1.txtOver.Text.Trim
         totwidth = LMargin
         rect = ev.MarginBounds
-        TotalFootWidth = rect.Right - ev.MarginBounds.Left
+        TotalFootWidth = rect.Right
         Dim substringsize As Single = 0
         Dim work As Single
         Dim sizetotal As Single
@@ -301,5 +308,7 @@ Module modPrintRoadGradeProfileRight
             nextPoint.Y = ypos
             ev.Graphics.DrawLine(printpen1, curPoint, nextPoint)
         Next
+        hdfont.Dispose()
+        printpen1.Dispose()
     End Sub
 End Module
