@@ -83,6 +83,7 @@ Module modPrintScourResultsNoOT
 
             pd.DefaultPageSettings.Landscape = False
             AddHandler pd.PrintPage, AddressOf pd_PrintPage
+            AddHandler pd.BeginPrint, AddressOf pd_BeginPrint
 
             If DoPreview = True Then
 
@@ -104,6 +105,16 @@ Module modPrintScourResultsNoOT
 
         End Try
 
+    End Sub
+
+    Private Sub pd_BeginPrint(ByVal sender As Object, ByVal e As PrintEventArgs)
+        FirstPage = True
+        PrintSummaryStarted = Not PrintSummary
+        PrintSummaryDone = Not PrintSummary
+        PrintDetailsStarted = Not PrintDetails
+        PrintDetailsDone = Not PrintDetails
+        PrintCoefficientsStarted = Not PrintCoefficients
+        PrintCoefficientsDone = Not PrintCoefficients
     End Sub
 
     ''' <summary>
@@ -249,6 +260,16 @@ Module modPrintScourResultsNoOT
         If PrintCoefficientsDone = False Then
 
             'Print the Bridge and Pier Coefficients
+            If PrintCoefficientsStarted = False AndAlso CurrentY > ypos Then
+                Using boldFont As New Font("Times New Roman", 11, FontStyle.Bold), rowFont As New Font("Times New Roman", 10)
+                    Dim NeededY As Single = CSng(2.2 * ev.Graphics.MeasureString("F", boldFont).Height + 1.2 * ev.Graphics.MeasureString("F", rowFont).Height)
+                    If CurrentY + NeededY > ev.MarginBounds.Bottom Then
+                        ev.HasMorePages = True
+                        Exit Sub
+                    End If
+                End Using
+            End If
+
             If PrintCoefficientsStarted = False Then
 
                 PrintTableHeader("Bridge and Pier Coefficients", CurrentY, ev)
@@ -442,7 +463,7 @@ Module modPrintScourResultsNoOT
         Dim CurrentX As Single = xpos
 
         Dim SublineWidth As Single
-        Dim XrightMargin As Single = ev.MarginBounds.Right - ev.MarginBounds.Left
+        Dim XrightMargin As Single = ev.MarginBounds.Right
         Dim irowtitle As Integer
         Dim ExtraX As Single
 
@@ -705,6 +726,10 @@ Module modPrintScourResultsNoOT
 
             ev.Graphics.DrawLine(myDrawPen, vStartPoint, vEndPoint)
         Next i
+
+        thisfont.Dispose()
+        myDrawPen.Dispose()
+        labelstringformat.Dispose()
 
     End Sub  'PrintDataPoint
 
