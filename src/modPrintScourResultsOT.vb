@@ -5,7 +5,7 @@ Imports System.Drawing
 ''' <summary>
 ''' Prints the scour report one page per PrintPage call. Each call resumes from the Started/Done
 ''' flags, lastlineprinted and ub, so these must persist between pages of one job. Only
-''' SendToPrinter resets them.
+''' SendToPrinter and the BeginPrint handler reset them.
 ''' </summary>
 Module modPrintScourResultsOT
 
@@ -73,26 +73,39 @@ Module modPrintScourResultsOT
 
         Try
 
-            Dim pd As New PrintDocument
+            Using pd As New PrintDocument
 
             pd.PrinterSettings.PrinterName = SelectedPrinter
 
             pd.DefaultPageSettings.Landscape = False
 
             AddHandler pd.PrintPage, AddressOf pd_PrintPage
+            AddHandler pd.BeginPrint, AddressOf pd_BeginPrint
 
             If DoPreview Then
-                Dim dlg As New PrintPreviewDialog()
-                dlg.Document = pd
-                dlg.ShowDialog()
+                Using dlg As New PrintPreviewDialog()
+                    dlg.Document = pd
+                    dlg.ShowDialog()
+                End Using
             Else
                 pd.Print()
             End If
+            End Using
 
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
 
+    End Sub
+
+    Private Sub pd_BeginPrint(ByVal sender As Object, ByVal ev As PrintEventArgs)
+        FirstPage = True
+        PrintSummaryStarted = Not PrintSummary
+        PrintSummaryDone = Not PrintSummary
+        PrintDetailsStarted = Not PrintDetails
+        PrintDetailsDone = Not PrintDetails
+        PrintCoefficientsStarted = Not PrintCoefficients
+        PrintCoefficientsDone = Not PrintCoefficients
     End Sub
 
     Private Sub pd_PrintPage(ByVal sender As Object, ByVal ev As System.Drawing.Printing.PrintPageEventArgs)
@@ -581,7 +594,7 @@ Module modPrintScourResultsOT
             ' wider than the line is therefore still drawn, and the loop cannot repeat forever.
             sText = ev.Graphics.MeasureString(Sites(i), TitleFont).Width
             ' We are out of room at the end, so go to the next line
-            If LeftofString + sText > ColWidth AndAlso LeftofString > xpos Then
+            If LeftofString - xpos + sText > ColWidth AndAlso LeftofString > xpos Then
                 ' i is not advanced here, so the same field is retried at the start of the next
                 ' line.
                 ypos += LineHeight
@@ -872,6 +885,10 @@ Module modPrintScourResultsOT
 
             ev.Graphics.DrawLine(myPen, b, e)
         Next
+
+        myPen.Dispose()
+        DataFont.Dispose()
+        sf.Dispose()
 
     End Sub
 
