@@ -24,11 +24,14 @@ Module modPrintSiteIdentification
             pd.PrinterSettings.PrinterName = SelectedPrinter
             ' No orientation is set, so the printer's default page settings apply.
             AddHandler pd.PrintPage, AddressOf pd_PrintPage
+            AddHandler pd.BeginPrint, AddressOf pd_BeginPrint
 
             If DoPreview Then
-                Dim dlg As New PrintPreviewDialog()
-                dlg.Document = pd
-                dlg.ShowDialog()
+                Using dlg As New PrintPreviewDialog()
+                    dlg.Document = pd
+                    dlg.ShowDialog()
+                End Using
+                pd.Dispose()
             Else
                 pd.Print()
             End If
@@ -39,6 +42,10 @@ Module modPrintSiteIdentification
 
     End Sub
 
+
+    Private Sub pd_BeginPrint(ByVal sender As Object, ByVal e As PrintEventArgs)
+        FirstPage = True
+    End Sub
 
     Private Sub pd_PrintPage(ByVal sender As Object, ByVal ev As System.Drawing.Printing.PrintPageEventArgs)
 
@@ -136,6 +143,8 @@ Module modPrintSiteIdentification
 
         ev.Graphics.DrawString(MainTitleString, TitleFont, Brushes.Black, xpos, ypos, sf)
         ypos += LineHeight
+        TitleFont.Dispose()
+        sf.Dispose()
 
     End Sub
 
@@ -280,6 +289,8 @@ Module modPrintSiteIdentification
 
         ' ypos is left at the top of the RANGE line, not below it.
         ypos = ypos2
+        DataFont.Dispose()
+        sf.Dispose()
 
     End Sub
 
