@@ -17,9 +17,10 @@ Module modPrintTheValleyCrossSectionPlot
             AddHandler pd.PrintPage, AddressOf pd_PrintPage
             pd.DefaultPageSettings.Landscape = True
             If DoPreview Then
-                Dim ppd As New PrintPreviewDialog
-                ppd.Document = pd
-                ppd.ShowDialog()
+                Using ppd As New PrintPreviewDialog
+                    ppd.Document = pd
+                    ppd.ShowDialog()
+                End Using
             Else
                 pd.Print()
             End If
