@@ -1,8 +1,8 @@
 Module modPrintTheValleyXSectionTable
 
     ''' <summary>
-    ''' This state lives across PrintPage calls within one job. SendToPrinter resets FirstPage and
-    ''' lastlineprinted so a preview followed by a print starts over.
+    ''' This state lives across PrintPage calls within one job. BeginPrint resets FirstPage and
+    ''' lastlineprinted at the start of every job so a preview followed by a print starts over.
     ''' </summary>
     Private FirstPage As Boolean
     Private AllLines As New List(Of XSectionValues)
@@ -24,6 +24,7 @@ Module modPrintTheValleyXSectionTable
 
             Dim pd As New Printing.PrintDocument
             pd.PrinterSettings.PrinterName = SelectedPrinter
+            AddHandler pd.BeginPrint, AddressOf pd_BeginPrint
             AddHandler pd.PrintPage, AddressOf pd_PrintPage
             If DoPreview Then
                 Dim ppd As New PrintPreviewDialog
@@ -37,6 +38,12 @@ Module modPrintTheValleyXSectionTable
             MessageBox.Show(ex.Message)
         End Try
 
+    End Sub
+
+    Private Sub pd_BeginPrint(ByVal sender As Object, _
+                              ByVal ev As System.Drawing.Printing.PrintEventArgs)
+        FirstPage = True
+        lastlineprinted = 0
     End Sub
 
     Private Sub pd_PrintPage(ByVal sender As Object, _
@@ -353,6 +360,9 @@ Module modPrintTheValleyXSectionTable
             p2.Y = ypos
             ev.Graphics.DrawLine(pen, p1, p2)
         Next
+
+        f.Dispose()
+        pen.Dispose()
 
     End Sub
 
