@@ -43,9 +43,11 @@ Module modPrintValleyRatingCurvePlot
                 Dim ppd As New PrintPreviewDialog
                 ppd.Document = pd
                 ppd.ShowDialog()
+                ppd.Dispose()
             Else
                 pd.Print()
             End If
+            pd.Dispose()
 
         Catch ex As Exception
             MessageBox.Show(ex.Message)
@@ -105,6 +107,7 @@ Module modPrintValleyRatingCurvePlot
         btop = btop + (1.1 * hHalf)
 
 
+        fMyFont.Dispose()
         fMyFont = New Font("Times New Roman", 9.0!)
         SS = SiteIDString()
         ev.Graphics.DrawString(SS, fMyFont, Brushes.Black, ileft, btop, StringFormat.GenericTypographic)
@@ -133,8 +136,8 @@ Module modPrintValleyRatingCurvePlot
 
         ' A zero or negative range would make the scales below divide by zero. The page then shows
         ' only the titles.
-        If (mXDatMax - mXDatMin) <= 0 Then Exit Sub
-        If (mYDatMax - mYDatMin) <= 0 Then Exit Sub
+        If (mXDatMax - mXDatMin) <= 0 Then fMyFont.Dispose() : Exit Sub
+        If (mYDatMax - mYDatMin) <= 0 Then fMyFont.Dispose() : Exit Sub
         mHeight = ev.PageBounds.Height
 
         s1 = ""
@@ -344,6 +347,10 @@ Module modPrintValleyRatingCurvePlot
         jtop = ((ev.PageBounds.Height - ev.MarginBounds.Bottom) + (1.5 * theight))
         thisprinty = mHeight - jtop
         ev.Graphics.DrawString(s1, fMyFont, Brushes.Blue, thisprintx, thisprinty)
+
+        PenAxis.Dispose()
+        PenLine.Dispose()
+        fMyFont.Dispose()
 
     End Sub
 End Module
