@@ -20,20 +20,27 @@ Module modPrintValleyStageCalcs
         ' 1 makes the first page begin with the first data row.
         lastlineprinted = 1
         Try
-            Dim pd As New PrintDocument
+            Using pd As New PrintDocument
             pd.PrinterSettings.PrinterName = SelectedPrinter
             AddHandler pd.PrintPage, AddressOf pd_PrintPage
+            AddHandler pd.BeginPrint, AddressOf pd_BeginPrint
             If DoPreview Then
-                Dim dialog As New PrintPreviewDialog
+                Using dialog As New PrintPreviewDialog
                 dialog.Document = pd
                 dialog.ShowDialog()
+                End Using
             Else
                 pd.Print()
             End If
+            End Using
         Catch x As Exception
             MessageBox.Show(x.Message)
         End Try
 
+    End Sub
+    Private Sub pd_BeginPrint(ByVal sender As Object, ByVal ev As PrintEventArgs)
+        FirstPage = True
+        lastlineprinted = 1
     End Sub
     Private Sub pd_PrintPage(ByVal sender As Object, ByVal ev As PrintPageEventArgs)
 
@@ -131,6 +138,9 @@ Module modPrintValleyStageCalcs
             ev.Graphics.DrawLine(p, p1, p2)
         Next
 
+        TextFont.Dispose()
+        p.Dispose()
+        sf.Dispose()
 
     End Sub
     Sub PrintTableHeader(ByRef ypos As Single, ByRef XCol() As Single, ByVal TopLine As List(Of XSectionValues), ByVal ev As PrintPageEventArgs)
@@ -196,6 +206,9 @@ Module modPrintValleyStageCalcs
             ev.Graphics.DrawLine(p, p1, p2)
         Next
 
+        TextFont.Dispose()
+        p.Dispose()
+        sf.Dispose()
 
     End Sub
     Sub PrintMainTitle(ByRef ypos As Single, ByVal ev As PrintPageEventArgs)
