@@ -20,21 +20,29 @@ Module modPrtPiers
         lastlineprinted = -1
 
         Try
-            Dim pd As New System.Drawing.Printing.PrintDocument
+            Using pd As New System.Drawing.Printing.PrintDocument
             pd.PrinterSettings.PrinterName = SelectedPrinter
             pd.DefaultPageSettings.Landscape = False
+            AddHandler pd.BeginPrint, AddressOf pd_BeginPrint
             AddHandler pd.PrintPage, AddressOf pd_PrintPage
             If DoPreview Then
-                Dim pdPreview As New PrintPreviewDialog
-                pdPreview.Document = pd
-                pdPreview.ShowDialog()
+                Using pdPreview As New PrintPreviewDialog
+                    pdPreview.Document = pd
+                    pdPreview.ShowDialog()
+                End Using
             Else
                 pd.Print()
             End If
+            End Using
 
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
+    End Sub
+    Private Sub pd_BeginPrint(ByVal sender As System.Object,
+                              ByVal ev As System.Drawing.Printing.PrintEventArgs)
+        FirstPage = True
+        lastlineprinted = -1
     End Sub
     ''' <summary>
     ''' Called once per page. Row 0 of AllLines is the column header and is repeated on every page.
@@ -141,6 +149,8 @@ Module modPrtPiers
             endingPoint.Y = CInt(ypos)
             ev.Graphics.DrawLine(blackPen, startingPoint, endingPoint)
         Next
+        blackPen.Dispose()
+        aFont.Dispose()
 
     End Sub
     ''' <summary>
@@ -209,6 +219,8 @@ Module modPrtPiers
             endingPoint.Y = CInt(ypos)
             ev.Graphics.DrawLine(blackPen, startingPoint, endingPoint)
         Next
+        blackPen.Dispose()
+        aFont.Dispose()
 
     End Sub
 
@@ -346,7 +358,7 @@ Module modPrtPiers
         Dim rightst As Single
         rightst = leftst
         With ev.MarginBounds
-            maxx = .Right - ev.MarginBounds.Left
+            maxx = .Right
         End With
         i = 0
         ' Lays the site details out left to right, starting a new line when the next item would
