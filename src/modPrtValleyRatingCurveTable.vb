@@ -21,21 +21,29 @@ Module modPrtValleyRatingCurveTable
         lastlineprinted = 1
 
         Try
-            Dim pd As New System.Drawing.Printing.PrintDocument
-            pd.PrinterSettings.PrinterName = SelectedPrinter
+            Using pd As New System.Drawing.Printing.PrintDocument
+                pd.PrinterSettings.PrinterName = SelectedPrinter
 
-            AddHandler pd.PrintPage, AddressOf pd_PrintPage
-            If DoPreview Then
-                Dim pdPreview As New PrintPreviewDialog
-                pdPreview.Document = pd
-                pdPreview.ShowDialog()
-            Else
-                pd.Print()
-            End If
+                AddHandler pd.BeginPrint, AddressOf pd_BeginPrint
+                AddHandler pd.PrintPage, AddressOf pd_PrintPage
+                If DoPreview Then
+                    Using pdPreview As New PrintPreviewDialog
+                        pdPreview.Document = pd
+                        pdPreview.ShowDialog()
+                    End Using
+                Else
+                    pd.Print()
+                End If
+            End Using
 
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
+    End Sub
+    Private Sub pd_BeginPrint(ByVal sender As System.Object, _
+                              ByVal ev As System.Drawing.Printing.PrintEventArgs)
+        FirstPage = True
+        lastlineprinted = 1
     End Sub
     ''' <summary>
     ''' Called once per page. Both header lines are repeated on every page, and lastlineprinted
@@ -141,6 +149,8 @@ Module modPrtValleyRatingCurveTable
             ev.Graphics.DrawLine(blackPen, startingPoint, endingPoint)
         Next
 
+        aFont.Dispose()
+        blackPen.Dispose()
     End Sub
     ''' <summary>
     ''' Draws the two header lines from the module's AllLines, not the list passed in, right-aligned
