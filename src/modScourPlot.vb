@@ -122,22 +122,24 @@ Module modScourPlot
 
         Try
             'create new instance of PrintDocument object to print
-            Dim pd As New System.Drawing.Printing.PrintDocument
-            pd.PrinterSettings.PrinterName = modPrinters.SelectedPrinter
-            'create event handler for PrintPage event
-            'the PrintPage event is raised for each page to be printed
-            AddHandler pd.PrintPage, AddressOf pd_PrintPage
-            ' Set on the default page settings so that the preview and the real print both use
-            ' landscape bounds and margins.
-            pd.DefaultPageSettings.Landscape = True
-            'add the code to open a print preview window or send it to the printer
-            If DoPreview Then
-                Dim dlg As New PrintPreviewDialog
-                dlg.Document = pd
-                dlg.ShowDialog()
-            Else
-                pd.Print()
-            End If
+            Using pd As New System.Drawing.Printing.PrintDocument
+                pd.PrinterSettings.PrinterName = modPrinters.SelectedPrinter
+                'create event handler for PrintPage event
+                'the PrintPage event is raised for each page to be printed
+                AddHandler pd.PrintPage, AddressOf pd_PrintPage
+                ' Set on the default page settings so that the preview and the real print both use
+                ' landscape bounds and margins.
+                pd.DefaultPageSettings.Landscape = True
+                'add the code to open a print preview window or send it to the printer
+                If DoPreview Then
+                    Using dlg As New PrintPreviewDialog
+                        dlg.Document = pd
+                        dlg.ShowDialog()
+                    End Using
+                Else
+                    pd.Print()
+                End If
+            End Using
 
         Catch ex As Exception
             ' A failure while printing, such as a printer name that is not installed, is shown
@@ -215,6 +217,7 @@ Module modScourPlot
 
         ev.Graphics.DrawString(sTitleline, printFont, System.Drawing.Brushes.Black, XPageTitleLeft, YPageTitletop)
 
+        printFont.Dispose()
         printFont = New Font("Times New Roman", 9)
         sTitleline = modSiteIdentification.SiteIDString()
         XPageTitleLeft = XStart + TextWidth
@@ -648,6 +651,13 @@ Module modScourPlot
                 ev.Graphics.DrawString(sString, printFont, System.Drawing.Brushes.Black, XLabel, YLabel)
             End If
         End If
+        myPen.Dispose()
+        DataPen.Dispose()
+        DeckPen.Dispose()
+        bluePen.Dispose()
+        DashPen.Dispose()
+        BankPen.Dispose()
+        printFont.Dispose()
     End Sub
 
     'Find printer margins needed for correct y tic label placement in Y direction
@@ -1121,6 +1131,12 @@ Module modScourPlot
             End If
         End If
 
+        myPen.Dispose()
+        DataPen.Dispose()
+        DeckPen.Dispose()
+        bluePen.Dispose()
+        DashPen.Dispose()
+        BankPen.Dispose()
         ' g must not be used after this point, which is why the helpers above run before it.
         g.Dispose()
 
@@ -1236,6 +1252,8 @@ Module modScourPlot
             YLabel = mHeight - YP - g.MeasureString(s, PicBox.Font).Height / 2
             g.DrawString(s, PicBox.Font, System.Drawing.Brushes.Black, XLabel, YLabel)
         Next i
+        PierBrush.Dispose()
+        myPen.Dispose()
 
 
     End Sub
@@ -1332,6 +1350,8 @@ Module modScourPlot
             YLabel = mHeight - YP - ev.Graphics.MeasureString(s, printFont).Height / 2
             ev.Graphics.DrawString(s, printFont, System.Drawing.Brushes.Black, XLabel, YLabel)
         Next i
+        PierBrush.Dispose()
+        myPen.Dispose()
 
 
     End Sub
