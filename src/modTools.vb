@@ -47,6 +47,10 @@ Module modTools
         mlNumMajorLines = 0
         ' The scaling below assumes MaxDatVal is greater than MinDatVal.
         DateRange = MaxDatVal - MinDatVal
+        ' A constant series takes its span from the size of MaxDatVal.
+        If DateRange = 0 Then
+            DateRange = Math.Abs(MaxDatVal)
+        End If
 
         Interval = 0
         Dim lScale As Double = 10
