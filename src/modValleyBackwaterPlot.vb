@@ -105,9 +105,12 @@ Module modValleyBackwaterPlot
                 Dim ppvw As New PrintPreviewDialog
                 ppvw.Document = pd
                 ppvw.ShowDialog()
+                ppvw.Dispose()
+                pd.Dispose()
                 Exit Sub
             End If
             pd.Print()
+            pd.Dispose()
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
@@ -149,6 +152,7 @@ Module modValleyBackwaterPlot
         APen = New Pen(Color.Black, 2)
         lineheight = 0
         textwidth = 0
+        If printFont IsNot Nothing Then printFont.Dispose()
         printFont = New Font("Times New Roman", 10, _
             FontStyle.Bold)
 
@@ -162,6 +166,7 @@ Module modValleyBackwaterPlot
         ev.Graphics.DrawString(StrTitle1, _
            printFont, Brushes.Black, YPoint, topmargin)
 
+        printFont.Dispose()
         printFont = New Font("Times New Roman", 9)
 
         StrTitle1 = modSiteIdentification.SiteIDString()
@@ -449,13 +454,15 @@ Module modValleyBackwaterPlot
         Dim YPoint As Single
         Dim Xpoint2 As Single
         Dim YPoint2 As Single
+        Dim SectionPen As New Pen(Color.Red, 2)
         For i = 1 To mNumSegments - 1
             XPoint = (xdata.GetPointX(i) - mXDatMin) * mXTwipsPerUnit + mXP(0)
             YPoint = (xdata.GetPointY(i) - dLowValleyElev - mYDatMin) * mYTwipsPerUnit + mYP(0)
             Xpoint2 = (xdata.GetPointX(i + 1) - mXDatMin) * mXTwipsPerUnit + mXP(0)
             YPoint2 = (xdata.GetPointY(i + 1) - dLowValleyElev - mYDatMin) * mYTwipsPerUnit + mYP(0)
-            ev.Graphics.DrawLine(New Pen(Color.Red, 2), XPoint, mHeight - YPoint, Xpoint2, mHeight - YPoint2) 'draw the section
+            ev.Graphics.DrawLine(SectionPen, XPoint, mHeight - YPoint, Xpoint2, mHeight - YPoint2) 'draw the section
         Next i
+        SectionPen.Dispose()
 
         Dim XIncrement As Single
         Dim XDatIncrement As Single
