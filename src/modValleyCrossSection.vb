@@ -234,7 +234,7 @@ Module modValleyCrossSection
                 If InStr(ParsedCB(j), ",") Then
                     ParsedCells = ParsedCB(j).Split(","c)
                 Else
-                    ParsedCells = ParsedCB(j).Split()
+                    ParsedCells = ParsedCB(j).Split(New Char() {}, StringSplitOptions.RemoveEmptyEntries)
 
                 End If
                 NumCols = ParsedCells.Length
