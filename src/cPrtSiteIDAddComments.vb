@@ -108,8 +108,8 @@ Public Class cPrtSiteIDAddComments
             PrintDone = True
             Exit Sub
         End If
-        ' If ypos is already past pageend, nothing is drawn.
-        If ypos > pageend Then Exit Sub 'are there any that fit?
+        ' If the first line would pass pageend, nothing is drawn.
+        If ypos + lineshift > pageend Then Exit Sub 'are there any that fit?
         Dim i As Integer = 0
         Dim x As Single = 0.0
         Dim y As Single = 0.0

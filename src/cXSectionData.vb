@@ -969,7 +969,7 @@ Public Class cXSectionData
         'Find the bottom elevation given a specified station value
         For i = 0 To mlNumSections
             If dStation >= mRawData(i).dStation Then
-                If dStation <= mRawData(i + 1).dStation Then
+                If dStation <= mRawData(i + 1).dStation AndAlso mRawData(i + 1).dStation > mRawData(i).dStation Then
                     dAlpha = (dStation - mRawData(i).dStation) / (mRawData(i + 1).dStation - mRawData(i).dStation)
                     BottomElevFromStation = mRawData(i).dElevation + dAlpha * (mRawData(i + 1).dElevation - mRawData(i).dElevation)
                     Exit For
