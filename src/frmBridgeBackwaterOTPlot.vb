@@ -33,6 +33,7 @@ Public Class frmBridgeBackwaterOTPlot
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         ' Disabled first so each enable gives a single plot.
         Timer1.Enabled = False
+        Panel1.Refresh()
         modBridgeBackwaterOTPlot.PlotTheData()
     End Sub
 

@@ -28,6 +28,7 @@ Public Class frmBridgeValleyBackwaterOTPlot
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         ' Disabled first so each start of the timer gives one redraw.
         Timer1.Enabled = False
+        Panel1.Refresh()
         modBridgeValleyBackwaterOTPlot.PlotTheData()
     End Sub
     Private Sub frmBridgeValleyBackwaterOTPlot_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

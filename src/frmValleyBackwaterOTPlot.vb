@@ -20,6 +20,7 @@ Public Class frmValleyBackwaterOTPlot
     End Sub
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         Timer1.Enabled = False
+        Panel1.Refresh()
         modValleyBackwaterOTPlot.PlotTheData()
     End Sub
     Private Sub frmValleyBackwaterOTPlot_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load

@@ -24,6 +24,7 @@ Public Class frmValleyBackwaterPlot
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         ' Turned off first so one timer start gives one plot.
         Timer1.Enabled = False
+        Panel1.Refresh()
         modValleyBackwaterPlot.PlotTheData()
     End Sub
     Private Sub frmValleyBackwaterPlot_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
