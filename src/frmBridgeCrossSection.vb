@@ -215,6 +215,7 @@ Public Class frmBridgeCrossSection
         Dim frmInsertRows1 As New frmInsertRows
         frmInsertRows1.CalledFrom = 3
         frmInsertRows1.ShowDialog()
+        frmInsertRows1.Dispose()
     End Sub
 
     ''' <summary>

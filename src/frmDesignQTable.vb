@@ -55,6 +55,7 @@ Public Class frmDesignQTable
         Dim NewForm As New frmInsertRows
         NewForm.CalledFrom = InsertRowsCallingForms.DesignQTable
         NewForm.ShowDialog()
+        NewForm.Dispose()
 
     End Sub
     Public Sub InsertBlankRows(ByVal NumRows As Integer)

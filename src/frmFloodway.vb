@@ -179,6 +179,7 @@ Public Class frmFloodway
         frmCopy.Top = 100
         frmCopy.WhichToCopyTo = CopyDesignQsTo.Floodway
         frmCopy.ShowDialog()
+        frmCopy.Dispose()
     End Sub
 
 End Class

@@ -415,6 +415,7 @@ Public Class frmOverFlowProfile
         Dim InsertRows As New frmInsertRows
         InsertRows.CalledFrom = InsertRowsCallingForms.RoadGradeProfile
         InsertRows.ShowDialog()
+        InsertRows.Dispose()
 
 
     End Sub

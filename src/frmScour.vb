@@ -1203,6 +1203,7 @@ Public Class frmScour
         frmDesignQsCopyTo.Top = 100
         frmDesignQsCopyTo.WhichToCopyTo = CopyDesignQsTo.Scour
         frmDesignQsCopyTo.ShowDialog()
+        frmDesignQsCopyTo.Dispose()
 
     End Sub
     ''' <summary>

@@ -1087,6 +1087,7 @@ Public Class frmScourOT
         ' False because this form is the overtopping variant.
         frm.CalledFromNoOT = False
         frm.ShowDialog()
+        frm.Dispose()
 
     End Sub
 
@@ -1500,6 +1501,7 @@ Public Class frmScourOT
         ' The copy targets this form's design Q table.
         temp.WhichToCopyTo = CopyDesignQsTo.ScourOT
         temp.ShowDialog()
+        temp.Dispose()
     End Sub
 
     Private Sub frmScourOT_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

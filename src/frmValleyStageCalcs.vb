@@ -449,6 +449,7 @@ Public Class frmValleyStageCalcs
         frmCopy.Top = 100
         frmCopy.WhichToCopyTo = CopyDesignQsTo.ValleyStageCalcs
         frmCopy.ShowDialog()
+        frmCopy.Dispose()
 
     End Sub
 
@@ -528,6 +529,7 @@ Public Class frmValleyStageCalcs
         Dim frmInsert As New frmInsertRows
         frmInsert.CalledFrom = 5    '' CalledFromValleyStageCalcsDataGrid
         frmInsert.ShowDialog()
+        frmInsert.Dispose()
     End Sub
     Sub InsertBlankRows(NumRows As Integer)
         modValleyStageCalcs.InsertEmptyRowsIntoDataTable(InsertRowsStartRow, NumRows)
