@@ -93,9 +93,12 @@ Public Class cPlotOverbankRoadGradeProfile
                 Dim oPrintPreview As New PrintPreviewDialog
                 oPrintPreview.Document = pd
                 oPrintPreview.ShowDialog()
+                oPrintPreview.Dispose()
+                pd.Dispose()
                 Exit Sub
             End If
             pd.Print()
+            pd.Dispose()
 
         Catch ex As Exception
             ' Any printing failure, such as an unknown printer name, is shown to the user and not

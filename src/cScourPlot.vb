@@ -93,9 +93,11 @@ Public Class cScourPlot
                 Dim ppvw As New PrintPreviewDialog()
                 ppvw.Document = pd
                 ppvw.ShowDialog()
+                ppvw.Dispose()
             Else
                 pd.Print()
             End If
+            pd.Dispose()
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try

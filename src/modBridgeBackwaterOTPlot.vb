@@ -78,9 +78,11 @@ Module modBridgeBackwaterOTPlot
 				thePreview = New System.Windows.Forms.PrintPreviewDialog
 				thePreview.Document = pd
 				thePreview.ShowDialog()
+				thePreview.Dispose()
 			Else
 				pd.Print()
 			End If
+			pd.Dispose()
 		Catch Ex As System.Exception
 			' Errors from printing or from the preview, such as an unknown printer name, are shown
 			' in a message box instead of being raised.

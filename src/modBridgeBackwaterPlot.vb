@@ -71,9 +71,11 @@ Module modBridgeBackwaterPlot
                 Dim DialPreview As PrintPreviewDialog = New PrintPreviewDialog
                 DialPreview.Document = pd
                 DialPreview.ShowDialog()
+                DialPreview.Dispose()
             Else
                 pd.Print()
             End If
+            pd.Dispose()
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try

@@ -82,9 +82,11 @@ Module modBridgeValleyBackwaterOTPlot
                 Dim ppvw As New PrintPreviewDialog
                 ppvw.Document = pd
                 ppvw.ShowDialog()
+                ppvw.Dispose()
             Else
                 pd.Print()
             End If
+            pd.Dispose()
 
         Catch ex As Exception
             MessageBox.Show(ex.Message)

@@ -98,9 +98,11 @@ Module modBridgeValleyBackwaterPlot
                 ppv = New PrintPreviewDialog
                 ppv.Document = pd
                 ppv.ShowDialog()
+                ppv.Dispose()
             Else
                 pd.Print()
             End If
+            pd.Dispose()
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try

@@ -29,9 +29,11 @@ Module modPrintBackWaterResultsNoOT
                 Dim pDlg As New PrintPreviewDialog
                 pDlg.Document = pd
                 pDlg.ShowDialog()
+                pDlg.Dispose()
             Else
                 pd.Print()
             End If
+            pd.Dispose()
 
 
         Catch ex As Exception

@@ -30,9 +30,11 @@ Module modPrintBackWaterResultsOT
                 Dim pDlg As New PrintPreviewDialog
                 pDlg.Document = pd
                 pDlg.ShowDialog()
+                pDlg.Dispose()
             Else
                 pd.Print()
             End If
+            pd.Dispose()
 
 
         Catch ex As Exception

@@ -50,10 +50,12 @@ Module modPrintDesignQTable
                 Dim pd_preview As New PrintPreviewDialog()
                 pd_preview.Document = pd
                 pd_preview.ShowDialog()
+                pd_preview.Dispose()
 
             Else
                 pd.Print()
             End If
+            pd.Dispose()
 
         Catch ex As Exception
             MessageBox.Show(ex.Message)

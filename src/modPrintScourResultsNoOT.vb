@@ -91,6 +91,7 @@ Module modPrintScourResultsNoOT
                 dlg.Document = pd
 
                 dlg.ShowDialog()
+                dlg.Dispose()
 
             Else
 
@@ -98,6 +99,7 @@ Module modPrintScourResultsNoOT
 
 
             End If 'DoPreview = True Then
+            pd.Dispose()
 
         Catch ex As Exception
 

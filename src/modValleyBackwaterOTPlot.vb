@@ -80,9 +80,11 @@ Module modValleyBackwaterOTPlot
                 PrintPreviewDial = New PrintPreviewDialog
                 PrintPreviewDial.Document = PrintDoc
                 PrintPreviewDial.ShowDialog()
+                PrintPreviewDial.Dispose()
             Else
                 PrintDoc.Print()
             End If
+            PrintDoc.Dispose()
 
         Catch ex As Exception
             ' Errors from printing or preview are shown to the user here and not rethrown, so the
