@@ -637,26 +637,25 @@ Module modScour
             Dim DR As DataRow = ScourSummaryResultsDT.NewRow
             ScourSummaryResultsDT.Rows.Add(DR)
         End While
-        ' The new column is named from j, not from the current column count. Callers must
-        ' therefore reach new columns in order, with j at most Columns.Count. Example: with
-        ' columns 0 and 1 present, j = 2 adds "R2".
+        ' Each new column is named from its own index, so a saved result that skips blank cells
+        ' may add several columns. Example: with columns 0 and 1 present, j = 3 adds "R2" and "R3".
         While (j > ScourSummaryResultsDT.Columns.Count - 1)
             Dim DC As DataColumn
             DC = New DataColumn
             DC.AllowDBNull = True
-            DC.ColumnName = "R" & j.ToString
-            DC.Caption = "R" & j.ToString
+            DC.ColumnName = "R" & ScourSummaryResultsDT.Columns.Count.ToString
+            DC.Caption = "R" & ScourSummaryResultsDT.Columns.Count.ToString
             DC.DataType = System.Type.GetType("System.String")
             DC.DefaultValue = ""
             ScourSummaryResultsDT.Columns.Add(DC)
             BindGridToTable(frmScour1.dgScourSummaryResults, ScourSummaryResultsDT)
 
-            ' The grid column at index j exists only because the bound grid adds a column when the
-            ' table gains one. Its header is not set from Caption here; Caption and name are both
-            ' "R" & j.
-            frmScour1.dgScourSummaryResults.Columns(j).SortMode = DataGridViewColumnSortMode.NotSortable
-            frmScour1.dgScourSummaryResults.Columns(j).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-            frmScour1.dgScourSummaryResults.Columns(j).HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
+            ' The grid column at the new index exists only because the bound grid adds a column when
+            ' the table gains one. Its header is not set from Caption here; Caption and name are the
+            ' same text.
+            frmScour1.dgScourSummaryResults.Columns(ScourSummaryResultsDT.Columns.Count - 1).SortMode = DataGridViewColumnSortMode.NotSortable
+            frmScour1.dgScourSummaryResults.Columns(ScourSummaryResultsDT.Columns.Count - 1).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+            frmScour1.dgScourSummaryResults.Columns(ScourSummaryResultsDT.Columns.Count - 1).HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
 
         End While
         ' Values are trimmed before storage. The cell is a string, so no number conversion happens
@@ -676,15 +675,15 @@ Module modScour
             Dim DC As DataColumn
             DC = New DataColumn
             DC.AllowDBNull = True
-            DC.ColumnName = "R" & j.ToString
-            DC.Caption = "R" & j.ToString
+            DC.ColumnName = "R" & ScourDetailsDT.Columns.Count.ToString
+            DC.Caption = "R" & ScourDetailsDT.Columns.Count.ToString
             DC.DataType = System.Type.GetType("System.String")
             DC.DefaultValue = ""
             ScourDetailsDT.Columns.Add(DC)
             BindGridToTable(frmScour1.dgScourDetails, ScourDetailsDT)
-            frmScour1.dgScourDetails.Columns(j).SortMode = DataGridViewColumnSortMode.NotSortable
-            frmScour1.dgScourDetails.Columns(j).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-            frmScour1.dgScourDetails.Columns(j).HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
+            frmScour1.dgScourDetails.Columns(ScourDetailsDT.Columns.Count - 1).SortMode = DataGridViewColumnSortMode.NotSortable
+            frmScour1.dgScourDetails.Columns(ScourDetailsDT.Columns.Count - 1).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+            frmScour1.dgScourDetails.Columns(ScourDetailsDT.Columns.Count - 1).HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
         End While
         ScourDetailsDT.Rows(i)(j) = tmptext.Trim
     End Sub
@@ -701,16 +700,16 @@ Module modScour
             Dim DC As DataColumn
             DC = New DataColumn
             DC.AllowDBNull = True
-            DC.ColumnName = "R" & j.ToString
-            DC.Caption = "R" & j.ToString
+            DC.ColumnName = "R" & DTScourPierCoefficents.Columns.Count.ToString
+            DC.Caption = "R" & DTScourPierCoefficents.Columns.Count.ToString
             DC.DataType = System.Type.GetType("System.String")
             DC.DefaultValue = ""
             DTScourPierCoefficents.Columns.Add(DC)
             BindGridToTable(frmScour1.dgPierCoefficients, DTScourPierCoefficents)
 
-            frmScour1.dgPierCoefficients.Columns(j).SortMode = DataGridViewColumnSortMode.NotSortable
-            frmScour1.dgPierCoefficients.Columns(j).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-            frmScour1.dgPierCoefficients.Columns(j).HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
+            frmScour1.dgPierCoefficients.Columns(DTScourPierCoefficents.Columns.Count - 1).SortMode = DataGridViewColumnSortMode.NotSortable
+            frmScour1.dgPierCoefficients.Columns(DTScourPierCoefficents.Columns.Count - 1).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+            frmScour1.dgPierCoefficients.Columns(DTScourPierCoefficents.Columns.Count - 1).HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
         End While
         DTScourPierCoefficents.Rows(i)(j) = tmptext.Trim
     End Sub

@@ -660,25 +660,24 @@ Module modScourOT
             ScourSummaryResultsDT.Rows.Add(myRow)
         Loop
 
-        ' Adds columns one per pass until index j exists. Each new column is named "R" plus j, not
-        ' its own index, so j should go up by at most one past the last column; a jump of two
-        ' would try to add the same name twice.
+        ' Adds columns one per pass until index j exists. Each new column is named "R" plus its own
+        ' index, so a jump of two past the last column adds two columns with different names.
         Do Until j <= ScourSummaryResultsDT.Columns.Count - 1
             Dim myColumn As DataColumn
             myColumn = New DataColumn()
             myColumn.AllowDBNull = True
-            myColumn.ColumnName = "R" + j.ToString
-            myColumn.Caption = "R" + j.ToString
+            myColumn.ColumnName = "R" + ScourSummaryResultsDT.Columns.Count.ToString
+            myColumn.Caption = "R" + ScourSummaryResultsDT.Columns.Count.ToString
             myColumn.DataType = System.Type.GetType("System.String")
             myColumn.DefaultValue = ""
             ScourSummaryResultsDT.Columns.Add(myColumn)
             BindGridToTable(frmScourOT1.dgScourSummaryResults, ScourSummaryResultsDT)
 
             ' The table is bound to the grid, so adding the column gives the grid a matching
-            ' column at index j. It gets the same styling as the columns set up at startup.
-            frmScourOT1.dgScourSummaryResults.Columns(j).SortMode = DataGridViewColumnSortMode.NotSortable
-            frmScourOT1.dgScourSummaryResults.Columns(j).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-            frmScourOT1.dgScourSummaryResults.Columns(j).HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
+            ' column at the new index. It gets the same styling as the columns set up at startup.
+            frmScourOT1.dgScourSummaryResults.Columns(ScourSummaryResultsDT.Columns.Count - 1).SortMode = DataGridViewColumnSortMode.NotSortable
+            frmScourOT1.dgScourSummaryResults.Columns(ScourSummaryResultsDT.Columns.Count - 1).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+            frmScourOT1.dgScourSummaryResults.Columns(ScourSummaryResultsDT.Columns.Count - 1).HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
 
         Loop
 
@@ -700,16 +699,16 @@ Module modScourOT
             Dim myColumn As DataColumn
             myColumn = New DataColumn()
             myColumn.AllowDBNull = True
-            myColumn.ColumnName = "R" + j.ToString
-            myColumn.Caption = "R" + j.ToString
+            myColumn.ColumnName = "R" + ScourDetailsDT.Columns.Count.ToString
+            myColumn.Caption = "R" + ScourDetailsDT.Columns.Count.ToString
             myColumn.DataType = System.Type.GetType("System.String")
             myColumn.DefaultValue = ""
             ScourDetailsDT.Columns.Add(myColumn)
             BindGridToTable(frmScourOT1.dgScourDetails, ScourDetailsDT)
 
-            frmScourOT1.dgScourDetails.Columns(j).SortMode = DataGridViewColumnSortMode.NotSortable
-            frmScourOT1.dgScourDetails.Columns(j).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-            frmScourOT1.dgScourDetails.Columns(j).HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
+            frmScourOT1.dgScourDetails.Columns(ScourDetailsDT.Columns.Count - 1).SortMode = DataGridViewColumnSortMode.NotSortable
+            frmScourOT1.dgScourDetails.Columns(ScourDetailsDT.Columns.Count - 1).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+            frmScourOT1.dgScourDetails.Columns(ScourDetailsDT.Columns.Count - 1).HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
 
         Loop
 
@@ -731,16 +730,16 @@ Module modScourOT
             Dim myColumn As DataColumn
             myColumn = New DataColumn()
             myColumn.AllowDBNull = True
-            myColumn.ColumnName = "R" + j.ToString
-            myColumn.Caption = "R" + j.ToString
+            myColumn.ColumnName = "R" + DTScourPierCoefficents.Columns.Count.ToString
+            myColumn.Caption = "R" + DTScourPierCoefficents.Columns.Count.ToString
             myColumn.DataType = System.Type.GetType("System.String")
             myColumn.DefaultValue = ""
             DTScourPierCoefficents.Columns.Add(myColumn)
             BindGridToTable(frmScourOT1.dgPierCoefficients, DTScourPierCoefficents)
 
-            frmScourOT1.dgPierCoefficients.Columns(j).SortMode = DataGridViewColumnSortMode.NotSortable
-            frmScourOT1.dgPierCoefficients.Columns(j).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-            frmScourOT1.dgPierCoefficients.Columns(j).HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
+            frmScourOT1.dgPierCoefficients.Columns(DTScourPierCoefficents.Columns.Count - 1).SortMode = DataGridViewColumnSortMode.NotSortable
+            frmScourOT1.dgPierCoefficients.Columns(DTScourPierCoefficents.Columns.Count - 1).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+            frmScourOT1.dgPierCoefficients.Columns(DTScourPierCoefficents.Columns.Count - 1).HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
 
         Loop
 
