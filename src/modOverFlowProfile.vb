@@ -164,7 +164,7 @@ Module modOverFlowProfile
                     If InStr(strings(rowLimit), ",") Then
                         parts = strings(rowLimit).Split(","c)
                     Else
-                        parts = strings(rowLimit).Split()
+                        parts = strings(rowLimit).Split(New Char() {}, StringSplitOptions.RemoveEmptyEntries)
                     End If
                     numCols = parts.Length
                     tmpt1 = ""
@@ -236,7 +236,7 @@ Module modOverFlowProfile
                     If InStr(strings(rowLimit), ",") Then
                         parts = strings(rowLimit).Split(","c)
                     Else
-                        parts = strings(rowLimit).Split()
+                        parts = strings(rowLimit).Split(New Char() {}, StringSplitOptions.RemoveEmptyEntries)
                     End If
                     numCols = parts.Length
                     tmpt1 = ""
