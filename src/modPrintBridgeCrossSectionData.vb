@@ -43,6 +43,7 @@ Module modPrintBridgeCrossSectionData
             pd.DefaultPageSettings.Landscape = False
 
             ' Add event handlers
+            AddHandler pd.BeginPrint, AddressOf pd_BeginPrint
             AddHandler pd.PrintPage, AddressOf pd_PrintPage
 
             ' Preview the report on the screen first
@@ -61,6 +62,11 @@ Module modPrintBridgeCrossSectionData
             MessageBox.Show(ex.Message)
         End Try
 
+    End Sub
+
+    Private Sub pd_BeginPrint(ByVal sender As Object, ByVal ev As PrintEventArgs)
+        FirstPage = True
+        lastlineprinted = -1
     End Sub
 
     Private Sub pd_PrintPage(ByVal sender As Object, ByVal ev As PrintPageEventArgs)
