@@ -295,6 +295,16 @@ Module modPrintScourResultsOT
 
         If PrintCoefficientsDone = False Then
 
+            If PrintCoefficientsStarted = False AndAlso MainTitlePos > ypos Then
+                Using boldFont As New Font("Times New Roman", 11, FontStyle.Bold), rowFont As New Font("Times New Roman", 10)
+                    Dim NeededY As Single = CSng(2.2 * ev.Graphics.MeasureString("F", boldFont).Height + 1.2 * ev.Graphics.MeasureString("F", rowFont).Height)
+                    If MainTitlePos + NeededY > ev.MarginBounds.Bottom Then
+                        ev.HasMorePages = True
+                        Exit Sub
+                    End If
+                End Using
+            End If
+
             ' If we have not juist started, we need to 
             ' finish this table
             If PrintCoefficientsStarted = False Then
