@@ -17,6 +17,7 @@ Public Class frmBackWater
     ''' </summary>
     Private Sub frmBackWater_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         'Don't want the form unloaded from the memory - this just makes it invisible to the user
+        If e.CloseReason <> CloseReason.UserClosing Then Exit Sub
         e.Cancel = True
         Me.Hide()
     End Sub

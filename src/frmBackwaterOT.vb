@@ -12,6 +12,7 @@ Public Class frmBackwaterOT
 
         ' Cancelling the close keeps the form alive, so ShowTheForm can show it again with the
         ' same grid contents.
+        If e.CloseReason <> CloseReason.UserClosing Then Exit Sub
         e.Cancel = True
         Me.Hide()
 

@@ -11,6 +11,7 @@ Public Class frmBridgeBackwaterOTPlot
     ''' form.
     ''' </summary>
     Private Sub frmBridgeBackwaterOTPlot_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        If e.CloseReason <> CloseReason.UserClosing Then Exit Sub
         e.Cancel = True
         Me.Hide()
     End Sub

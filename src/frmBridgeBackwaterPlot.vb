@@ -10,6 +10,7 @@ Public Class frmBridgeBackwaterPlot
     ''' ShowTheForm.
     ''' </summary>
     Private Sub frmBridgeBackwaterPlot_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+        If e.CloseReason <> CloseReason.UserClosing Then Exit Sub
         e.Cancel = True
         Me.Hide()
     End Sub

@@ -18,6 +18,7 @@ Public Class frmBridgeCrossSection
     Private Sub frmBridgeCrossSection_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Closing only hides the form, so the instance, its grid and its text boxes keep their
         ' values and the form can be shown again.
+        If e.CloseReason <> CloseReason.UserClosing Then Exit Sub
         e.Cancel = True
         Me.Hide()
 

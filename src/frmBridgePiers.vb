@@ -31,6 +31,7 @@ Public Class frmBridgePiers
     ''' </summary>
     Private Sub frmBridgePiers_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         'THIS ALLOWS THIS FORM NOT TO BE CLOSED BY THE USER AND INSTEAD BE HIDDEN.
+        If e.CloseReason <> CloseReason.UserClosing Then Exit Sub
         e.Cancel = True
         Me.Hide()
     End Sub

@@ -16,6 +16,7 @@ Public Class frmBridgeValleyBackwaterPlot
     Private Sub frmBridgeValleyBackwaterPlot_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Cancelling the close hides the form instead of disposing it, so the same instance is
         ' shown again.
+        If e.CloseReason <> CloseReason.UserClosing Then Exit Sub
         e.Cancel = True
         Me.Hide()
     End Sub

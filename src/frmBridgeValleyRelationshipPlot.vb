@@ -12,6 +12,7 @@ Public Class frmBridgeValleyRelationshipPlot
     Private Sub frmBridgeValleyRelationshipPlot_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Cancel so the form is hidden, not disposed, and can be shown again with the same
         ' instance.
+        If e.CloseReason <> CloseReason.UserClosing Then Exit Sub
         e.Cancel = True
         Me.Hide()
     End Sub

@@ -13,6 +13,7 @@ Public Class frmDesignQTable
     ''' shows, survive for the next time it is opened.
     ''' </summary>
     Private Sub frmDesignQTable_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        If e.CloseReason <> CloseReason.UserClosing Then Exit Sub
         e.Cancel = True
         Me.Hide()
     End Sub

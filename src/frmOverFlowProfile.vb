@@ -47,6 +47,7 @@ Public Class frmOverFlowProfile
 
         ' Cancelling the close and hiding the form keeps this instance and its data for the next
         ' ShowTheForm call.
+        If e.CloseReason <> CloseReason.UserClosing Then Exit Sub
         e.Cancel = True 'This cancels the close event.
         Me.Hide() 'This simply hides the form.
 

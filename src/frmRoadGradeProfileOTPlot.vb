@@ -23,6 +23,7 @@ Public Class frmRoadGradeProfileOTPlot
     Private Sub frmRoadGradeProfileOTPlot_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         '-- Instead of closing the window, Cancel the close and hide.
+        If e.CloseReason <> CloseReason.UserClosing Then Exit Sub
         e.Cancel = True     '-- Cancel the attempt to close the form.
         ' Because the form is never closed, Load runs only on the first Show, so the window keeps
         ' its first placement.

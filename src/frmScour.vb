@@ -13,6 +13,7 @@ Public Class frmScour
     ''' ShowTheForm can show it again unchanged.
     ''' </summary>
     Private Sub frmScour_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        If e.CloseReason <> CloseReason.UserClosing Then Exit Sub
         e.Cancel = True
         Me.Hide()
     End Sub

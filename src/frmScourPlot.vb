@@ -11,6 +11,7 @@ Public Class frmScourPlot
     Private Sub frmScourPlot_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Closing is cancelled and the form only hidden, so the same instance keeps its
         ' ScourPlotData and its checked flag for the next showing.
+        If e.CloseReason <> CloseReason.UserClosing Then Exit Sub
         e.Cancel = True
         Me.Hide()
     End Sub

@@ -9,6 +9,7 @@ Public Class frmSoilD50
     End Sub
     Private Sub frmSoilD50_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Hiding instead of closing keeps this instance and its entered values for reuse.
+        If e.CloseReason <> CloseReason.UserClosing Then Exit Sub
         e.Cancel = True
         Me.Hide()
     End Sub

@@ -5,6 +5,7 @@ Public Class frmValleyBackwaterOTPlot
     End Sub
     Private Sub frmValleyBackwaterOTPlot_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Cancelling keeps this instance alive for reuse; the X button only hides it.
+        If e.CloseReason <> CloseReason.UserClosing Then Exit Sub
         e.Cancel = True
         Me.Hide()
     End Sub

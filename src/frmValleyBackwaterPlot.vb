@@ -9,6 +9,7 @@ Public Class frmValleyBackwaterPlot
     Private Sub frmValleyBackwaterPlot_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Cancelling keeps this instance for ShowTheForm to show again; the X button only hides
         ' it.
+        If e.CloseReason <> CloseReason.UserClosing Then Exit Sub
         e.Cancel = True
         Me.Hide()
     End Sub

@@ -18,6 +18,7 @@ Public Class frmValleyCrossSection
     ''' </summary>
     Private Sub frmValleyCrossSection_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Instead of closing window, it gets hidden
+        If e.CloseReason <> CloseReason.UserClosing Then Exit Sub
         e.Cancel = True
         Hide()
     End Sub

@@ -13,6 +13,7 @@ Public Class frmValleyRatingCurve
     Private Sub frmValleyRatingCurve_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         ' Closing is cancelled and the form is only hidden, so this one instance keeps its inputs,
         ' table, HasPlot and SavedRatingCurve between showings.
+        If e.CloseReason <> CloseReason.UserClosing Then Exit Sub
         e.Cancel = True
         Me.Hide()
     End Sub

@@ -34,6 +34,7 @@ Public Class frmValleyStageCalcs
     Private Sub frmValleyStageCalcs_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Closing only hides the form, so this instance and its grid contents survive for
         ' ShowTheForm to show again.
+        If e.CloseReason <> CloseReason.UserClosing Then Exit Sub
         e.Cancel = True
         Me.Hide()
     End Sub
