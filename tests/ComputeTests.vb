@@ -105,6 +105,15 @@ Public Class ComputeTests
                          Assert.Equal(CType(g.DataSource, DataTable).Columns.Count, g.Columns.Count)
                          Assert.True(g.Columns.Count > 1)
                      Next
+
+                     ' A blank first result is not saved, so the next one in its row lies two
+                     ' columns past the last: both columns are added, each under its own name.
+                     IO.File.WriteAllLines(path, IO.File.ReadAllLines(path).Where(Function(l) Not l.StartsWith("""[BACKWATERCACULATEDVALUES]"",0,1,") AndAlso Not l.StartsWith("""[SCOURNOOTSUMMARYINFO]"",0,1,")))
+                     Dim summaryRow0 = RowTexts(modScour.ScourSummaryResultsDT, 0)
+                     My.Forms.frmMain.ShowTheFileOpenDialog()
+                     Assert.Equal("", RowTexts(modBackWater.BackwaterCalcsDT, 0)(0))
+                     Assert.Equal({"0.09", "0.12", "0.15"}, RowTexts(modBackWater.BackwaterCalcsDT, 2))
+                     Assert.Equal({""}.Concat(summaryRow0.Skip(1)), RowTexts(modScour.ScourSummaryResultsDT, 0))
                      Application.DoEvents()
                  End Sub)
     End Sub
