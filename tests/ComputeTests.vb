@@ -117,4 +117,23 @@ Public Class ComputeTests
                      Application.DoEvents()
                  End Sub)
     End Sub
+
+    ''' <summary>
+    ''' The rules that the plots and the backwater rest on, at the edges of their ranges.
+    ''' </summary>
+    <Fact>
+    Public Sub ConstantPlotDataAndKsBelowItsFit()
+        ' A flat series, such as a level road profile, still gets one interval around its value.
+        Dim minPlot, maxPlot As Double, lines, digits As Integer
+        Dim t As New Threading.Thread(Sub() SetPlottingRange(105, 105, minPlot, maxPlot, lines, digits)) With {.IsBackground = True}
+        t.Start()
+        Assert.True(t.Join(5000), "SetPlottingRange did not end")
+        Assert.True(minPlot < 105 AndAlso 105 <= maxPlot, minPlot & " " & maxPlot)
+
+        ' The Ks fit holds from M = 0.3 up; a smaller M is taken at 0.3.
+        OnUi(Sub()
+                 Dim isError As Boolean, message As String = ""
+                 Assert.Equal(GetDelKsACN(1, 0.3, isError, message), GetDelKsACN(1, 0.15, isError, message))
+             End Sub)
+    End Sub
 End Class
