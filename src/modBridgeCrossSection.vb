@@ -217,13 +217,12 @@ Module modBridgeCrossSection
             'many times in the grid when pasting and the last rows of data exceeded the number of rows in the grid
             'causing DataGridView1.current.row.index to become 0 and that screws things up.)
             If linesOfText(iRow) <> "" Then
-                ' A comma takes precedence over spaces. Without one, Split breaks on every single
-                ' whitespace character, so two adjacent spaces give an empty part and the
-                ' elevation may come out blank.
+                ' A comma takes precedence over spaces. Without one, the line is split on runs of
+                ' whitespace.
                 If InStr(linesOfText(iRow), ",") Then
                     sValues = linesOfText(iRow).Split(","c)
                 Else
-                    sValues = linesOfText(iRow).Split
+                    sValues = linesOfText(iRow).Split(New Char() {}, StringSplitOptions.RemoveEmptyEntries)
                 End If
                 numValues = sValues.Length
                 tmpt1 = ""
