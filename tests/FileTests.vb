@@ -19,23 +19,30 @@ Public Class FileTests
     Public Sub SaveAsNewAndOpen()
         Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "quanovio_saveas.ibh")
         If IO.File.Exists(path) Then IO.File.Delete(path)
-        Messages(Sub()
-                     OpenProject("sample.ibh")
-                     frmSiteIdentification1.txtProjectTitle.Text = "Rte 12 over Dry Creek ""Main"" crossing"
-                     Dim before = Inputs()
-                     Assert.Equal({"Rte 12 over Dry Creek ""Main"" crossing", "Adams"}, before.Take(2))
-                     Assert.Equal({"12", "0.0015", "85", "3", "Regional regression equations (made-up values for testing)", "1", "1.0", "9", "103.0", "2"}, before.Skip(3).Take(10))
+        Dim shown = Messages(Sub()
+                                 OpenProject("sample.ibh")
+                                 frmSiteIdentification1.txtProjectTitle.Text = "Rte 12 over Dry Creek ""Main"" crossing"
+                                 Dim before = Inputs()
+                                 Assert.Equal({"Rte 12 over Dry Creek ""Main"" crossing", "Adams"}, before.Take(2))
+                                 Assert.Equal({"12", "0.0015", "85", "3", "Regional regression equations (made-up values for testing)", "1", "1.0", "9", "103.0", "2"}, before.Skip(3).Take(10))
 
-                     FileToPick = path
-                     My.Forms.frmMain.SaveAsToolStripMenuItem.PerformClick()
-                     My.Forms.frmMain.NewToolStripMenuItem.PerformClick()
-                     Dim afterNew = Inputs()
-                     Assert.Equal("8", afterNew(6)) ' New puts back the standard return periods
-                     Assert.All(afterNew.Where(Function(v, i) i <> 6), Sub(v) Assert.True(v = "" OrElse v = "0", v))
+                                 FileToPick = path
+                                 My.Forms.frmMain.SaveAsToolStripMenuItem.PerformClick()
+                                 My.Forms.frmMain.NewToolStripMenuItem.PerformClick()
+                                 Dim afterNew = Inputs()
+                                 Assert.Equal("8", afterNew(6)) ' New puts back the standard return periods
+                                 Assert.All(afterNew.Where(Function(v, i) i <> 6), Sub(v) Assert.True(v = "" OrElse v = "0", v))
 
-                     My.Forms.frmMain.ShowTheFileOpenDialog()
-                     before(0) = "Rte 12 over Dry Creek ''Main'' crossing"
-                     Assert.Equal(before, Inputs())
-                 End Sub)
+                                 My.Forms.frmMain.ShowTheFileOpenDialog()
+                                 before(0) = "Rte 12 over Dry Creek ''Main'' crossing"
+                                 Assert.Equal(before, Inputs())
+
+                                 ' An empty file is refused with a message, and the dialog asks again.
+                                 FileToPick = IO.Path.GetTempFileName()
+                                 AfterMessage = Sub() FileToPick = path
+                                 My.Forms.frmMain.ShowTheFileOpenDialog()
+                                 Assert.Equal(before, Inputs())
+                             End Sub)
+        Assert.Equal("The file selected does not appear to be an Zallerel Bridge Backwater software data file.", shown.Last())
     End Sub
 End Class

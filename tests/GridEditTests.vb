@@ -42,6 +42,19 @@ Public Class GridEditTests
                      SelectRow(frmValleyStageCalcs1.dgStageCalcs, 0)
                      frmValleyStageCalcs1.PasteFromClipBoard()
                      Assert.Equal({"100 90.5", "120 88.0", "140 91.2"}, {0, 1, 2}.Select(Function(i) Cells(ValleyStageCalcsDataTable, i, "Return Period", "Q")))
+
+                     ' One line with no line end, its values set apart by several spaces.
+                     Clipboard.SetText("60    85.5")
+                     SelectRow(frmDesignQTable1.dgDesignQTable, 0)
+                     frmDesignQTable1.PasteFromClipBoard()
+                     SelectRow(frmValleyCrossSection1.dgTWXSection, 0)
+                     frmValleyCrossSection1.PasteFromClipBoard()
+                     SelectRow(frmBridgeCrossSection1.dgBridgeCrossSection, 0)
+                     frmBridgeCrossSection1.PasteFromClipBoard()
+                     SelectRow(frmOverFlowProfile1.dgRoadGradeProfile, 0)
+                     frmOverFlowProfile1.PasteFromClipBoard("dgRoadGradeProfile")
+                     Assert.Equal({"60 85.5", "60 85.5", "60 85.5", "60 85.5"}, {Cells(DesignQTableDT, 0, "ReturnPeriod", "Q"), Cells(TWDataTable, 0, "Station", "Elevation"),
+                                  Cells(BridgeCrossSectionDataTable, 0, "Station", "Elevation"), Cells(LeftRoadGradeProfileDT, 0, "Station", "Elevation")})
                  End Sub)
     End Sub
 
@@ -63,7 +76,13 @@ Public Class GridEditTests
                                  RowsToInsert = "1"
                                  frmDesignQTable1.TryInsertBlankRows()
                                  Assert.Equal({" ", "25 777"}, {0, 1}.Select(Function(i) Cells(DesignQTableDT, i, "ReturnPeriod", "Q")))
+
+                                 ' A count past the integer range is refused with a message.
+                                 Dim dialog As New frmInsertRows()
+                                 dialog.txtNumberOfRows.Text = "3000000000"
+                                 Assert.False(dialog.IsValidData())
+                                 dialog.Dispose()
                              End Sub)
-        Assert.Empty(shown)
+        Assert.Equal({"The value entered for the rows is too large."}, shown)
     End Sub
 End Class

@@ -3,8 +3,8 @@ Imports System.Threading
 
 ''' <summary>
 ''' Runs every test body on one UI thread with a message loop, starts the program once by showing
-''' frmMain, and answers the program's dialogs: a message box is closed and its
-''' text recorded (so is an exception in the message loop), a file dialog is given FileToPick, the insert-rows dialog RowsToInsert, the copy-design-Q dialog its Copy.
+''' frmMain, and answers the program's dialogs: a message box is closed, its text recorded (so is
+''' an exception in the message loop) and AfterMessage run once, a file dialog is given FileToPick, the insert-rows dialog RowsToInsert, the copy-design-Q dialog its Copy.
 ''' </summary>
 Module TestSupport
     Private UiThread As Thread
@@ -13,6 +13,7 @@ Module TestSupport
     Private ReadOnly Shown As New List(Of String)
     Public FileToPick As String
     Public RowsToInsert As String = "1"
+    Public AfterMessage As Action
 
     Private Function FieldOf(ByVal o As Object, ByVal t As Type, ByVal name As String) As Object
         Return t.GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(o)
@@ -23,6 +24,7 @@ Module TestSupport
             If f.GetType().Name = "MessageBoxForm" Then
                 Shown.Add(CStr(FieldOf(f, f.GetType(), "msgbox_text")))
                 f.Close()
+                If AfterMessage IsNot Nothing Then AfterMessage() : AfterMessage = Nothing
             ElseIf f.GetType().Name = "DialogForm" AndAlso TypeOf FieldOf(f, f.GetType(), "owner") Is FileDialog Then
                 Dim dlg As Object = FieldOf(f, f.GetType(), "owner")
                 CType(FieldOf(dlg, GetType(FileDialog), "fileNameComboBox"), ComboBox).Text = FileToPick
