@@ -979,7 +979,7 @@ Label_Skip:
 
     Private Sub btnCopyDesignQs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCopyDesignQs.Click
         'copies the Design Qs to the backwater table
-        Dim frmITest As frmCopyDesignQsTo
+        Dim frmCopy As frmCopyDesignQsTo
         Dim ErrMsg As String = ""
 
         ' NoValidDesignQs returns True with a message when there is nothing to copy, and then no
@@ -989,15 +989,15 @@ Label_Skip:
             Exit Sub
         Else
             'Set the flag so the code knows where the user clicked the button from
-            frmITest = New frmCopyDesignQsTo
+            frmCopy = New frmCopyDesignQsTo
             ' Display the form to the user
-            frmITest.Left = 100
-            frmITest.Top = 100
+            frmCopy.Left = 100
+            frmCopy.Top = 100
             ' Set before ShowDialog so the modal dialog knows to copy into the backwater table and
             ' not elsewhere.
-            frmITest.WhichToCopyTo = CopyDesignQsTo.Backwater
-            frmITest.ShowDialog()
-            frmITest.Dispose()
+            frmCopy.WhichToCopyTo = CopyDesignQsTo.Backwater
+            frmCopy.ShowDialog()
+            frmCopy.Dispose()
 
         End If
 

@@ -1494,14 +1494,14 @@ Public Class frmScourOT
             MessageBox.Show(msg)
             Return
         End If
-        Dim temp As frmCopyDesignQsTo
-        temp = New frmCopyDesignQsTo
-        temp.Left = 100
-        temp.Top = 100
+        Dim frmCopy As frmCopyDesignQsTo
+        frmCopy = New frmCopyDesignQsTo
+        frmCopy.Left = 100
+        frmCopy.Top = 100
         ' The copy targets this form's design Q table.
-        temp.WhichToCopyTo = CopyDesignQsTo.ScourOT
-        temp.ShowDialog()
-        temp.Dispose()
+        frmCopy.WhichToCopyTo = CopyDesignQsTo.ScourOT
+        frmCopy.ShowDialog()
+        frmCopy.Dispose()
     End Sub
 
     Private Sub frmScourOT_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
