@@ -94,6 +94,7 @@ Public Class ComputeTests
         Messages(Sub()
                      OpenProject("sample.ibh")
                      For Each b In {frmBackWater1.btnComputeBackwaters, frmBackwaterOT1.btnComputeBackwater, frmScour1.btnComputeScourNoOT, frmFloodway1.btnComputeFloodway}
+                         b.FindForm().Show()
                          b.PerformClick()
                      Next
                      modFileHandling.WriteFile(path)
