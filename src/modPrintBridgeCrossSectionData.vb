@@ -27,10 +27,6 @@ Module modPrintBridgeCrossSectionData
     Private lastlineprinted As Integer
 
     Public Sub SendToPrinter(ByVal DoPreview As Boolean)
-        ' Reset here because module fields keep their values from the previous print or preview.
-        FirstPage = True
-        lastlineprinted = -1
-
         Try
 
             ' Create a Printer object
@@ -65,6 +61,7 @@ Module modPrintBridgeCrossSectionData
     End Sub
 
     Private Sub pd_BeginPrint(ByVal sender As Object, ByVal ev As PrintEventArgs)
+        ' Reset here because module fields keep their values from the previous print or preview.
         FirstPage = True
         lastlineprinted = -1
     End Sub

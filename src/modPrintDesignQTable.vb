@@ -28,11 +28,6 @@ Module modPrintDesignQTable
     Private xcol(2) As Single
 
     Public Sub SendToPrinter(ByVal DoPreview As Boolean)
-        FirstPage = True
-        ' Rows 0 and 1 are the two heading lines, so data printing starts at row 2.
-        lastlineprinted = 1
-        PrintDesignQTableDone = False
-
         Try
 
             ' Create a Printer object
@@ -65,6 +60,7 @@ Module modPrintDesignQTable
 
     Private Sub pd_BeginPrint(ByVal sender As Object, ByVal ev As PrintEventArgs)
         FirstPage = True
+        ' Rows 0 and 1 are the two heading lines, so data printing starts at row 2.
         lastlineprinted = 1
         PrintDesignQTableDone = False
     End Sub

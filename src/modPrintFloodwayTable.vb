@@ -12,11 +12,6 @@ Module modPrintFloodwayTable
     Private lastlineprinted As Integer ' 0 based
 
     Public Sub SendToPrinter(ByVal DoPreview As Boolean)
-        ' Both must be reset here because the module keeps them between jobs; otherwise a later
-        ' job would skip the title and resume after the last page break of the earlier one.
-        FirstPage = True
-        lastlineprinted = -1
-
         Try
             Dim pd As System.Drawing.Printing.PrintDocument = New System.Drawing.Printing.PrintDocument
 
@@ -47,6 +42,8 @@ Module modPrintFloodwayTable
 
 
     Private Sub pd_BeginPrint(ByVal sender As Object, ByVal ev As PrintEventArgs)
+        ' Both must be reset here because the module keeps them between jobs; otherwise a later
+        ' job would skip the title and resume after the last page break of the earlier one.
         FirstPage = True
         lastlineprinted = -1
     End Sub

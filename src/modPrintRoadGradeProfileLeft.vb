@@ -14,9 +14,6 @@ Module modPrintRoadGradeProfileLeft
 
 
     Public Sub SendToPrinter(ByVal DoPreview As Boolean)
-        FirstPage = True
-        lastlineprinted = -1
-
         Try
             Dim pd As System.Drawing.Printing.PrintDocument = New System.Drawing.Printing.PrintDocument
 

@@ -6,9 +6,6 @@ Module modPrintRoadGradeProfileRight
     Private xcol() As Single
     Private lastlineprinted As Integer
     Public Sub SendToPrinter(ByVal DoPreview As Boolean)
-        ' Reset the paging state so each new print or preview starts from the first page.
-        FirstPage = True
-        lastlineprinted = -1
         Try
             Dim pd As New PrintDocument
             pd.PrinterSettings.PrinterName = modPrinters.SelectedPrinter
@@ -29,6 +26,7 @@ Module modPrintRoadGradeProfileRight
         End Try
     End Sub
     Private Sub pd_BeginPrint(ByVal sender As Object, ByVal ev As PrintEventArgs)
+        ' Reset the paging state so each new print or preview starts from the first page.
         FirstPage = True
         lastlineprinted = -1
     End Sub

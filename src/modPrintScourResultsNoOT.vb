@@ -42,37 +42,6 @@ Module modPrintScourResultsNoOT
     Dim lastlineprinted As Integer
 
     Public Sub SendToPrinter(ByVal DoPreview As Boolean)
-
-        ' Reset on every call so the title block and general table print again at the start of
-        ' each preview or print run.
-        FirstPage = True
-
-        ' A section that is not wanted is marked both started and done, so pd_PrintPage skips it
-        ' entirely.
-        If PrintSummary = True Then
-            PrintSummaryStarted = False
-            PrintSummaryDone = False
-        Else
-            PrintSummaryStarted = True
-            PrintSummaryDone = True
-        End If
-
-        If PrintDetails = True Then
-            PrintDetailsStarted = False
-            PrintDetailsDone = False
-        Else
-            PrintDetailsStarted = True
-            PrintDetailsDone = True
-        End If
-
-        If PrintCoefficients = True Then
-            PrintCoefficientsStarted = False
-            PrintCoefficientsDone = False
-        Else
-            PrintCoefficientsStarted = True
-            PrintCoefficientsDone = True
-        End If
-
         Try
 
             Dim pd As New System.Drawing.Printing.PrintDocument
@@ -110,13 +79,35 @@ Module modPrintScourResultsNoOT
     End Sub
 
     Private Sub pd_BeginPrint(ByVal sender As Object, ByVal e As PrintEventArgs)
+        ' Reset on every call so the title block and general table print again at the start of
+        ' each preview or print run.
         FirstPage = True
-        PrintSummaryStarted = Not PrintSummary
-        PrintSummaryDone = Not PrintSummary
-        PrintDetailsStarted = Not PrintDetails
-        PrintDetailsDone = Not PrintDetails
-        PrintCoefficientsStarted = Not PrintCoefficients
-        PrintCoefficientsDone = Not PrintCoefficients
+
+        ' A section that is not wanted is marked both started and done, so pd_PrintPage skips it
+        ' entirely.
+        If PrintSummary = True Then
+            PrintSummaryStarted = False
+            PrintSummaryDone = False
+        Else
+            PrintSummaryStarted = True
+            PrintSummaryDone = True
+        End If
+
+        If PrintDetails = True Then
+            PrintDetailsStarted = False
+            PrintDetailsDone = False
+        Else
+            PrintDetailsStarted = True
+            PrintDetailsDone = True
+        End If
+
+        If PrintCoefficients = True Then
+            PrintCoefficientsStarted = False
+            PrintCoefficientsDone = False
+        Else
+            PrintCoefficientsStarted = True
+            PrintCoefficientsDone = True
+        End If
     End Sub
 
     ''' <summary>

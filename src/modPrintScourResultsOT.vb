@@ -5,7 +5,7 @@ Imports System.Drawing
 ''' <summary>
 ''' Prints the scour report one page per PrintPage call. Each call resumes from the Started/Done
 ''' flags, lastlineprinted and ub, so these must persist between pages of one job. Only
-''' SendToPrinter and the BeginPrint handler reset them.
+''' the BeginPrint handler resets them, at the start of each job.
 ''' </summary>
 Module modPrintScourResultsOT
 
@@ -39,7 +39,34 @@ Module modPrintScourResultsOT
     Private lastlineprinted As Integer
 
     Public Sub SendToPrinter(ByVal DoPreview As Boolean)
+        Try
 
+            Using pd As New PrintDocument
+
+            pd.PrinterSettings.PrinterName = SelectedPrinter
+
+            pd.DefaultPageSettings.Landscape = False
+
+            AddHandler pd.PrintPage, AddressOf pd_PrintPage
+            AddHandler pd.BeginPrint, AddressOf pd_BeginPrint
+
+            If DoPreview Then
+                Using dlg As New PrintPreviewDialog()
+                    dlg.Document = pd
+                    dlg.ShowDialog()
+                End Using
+            Else
+                pd.Print()
+            End If
+            End Using
+
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
+
+    End Sub
+
+    Private Sub pd_BeginPrint(ByVal sender As Object, ByVal ev As PrintEventArgs)
         ' The title and general information table print on the first page whether or not any
         ' section flag is set.
         FirstPage = True
@@ -70,42 +97,6 @@ Module modPrintScourResultsOT
             PrintCoefficientsStarted = True
             PrintCoefficientsDone = True
         End If
-
-        Try
-
-            Using pd As New PrintDocument
-
-            pd.PrinterSettings.PrinterName = SelectedPrinter
-
-            pd.DefaultPageSettings.Landscape = False
-
-            AddHandler pd.PrintPage, AddressOf pd_PrintPage
-            AddHandler pd.BeginPrint, AddressOf pd_BeginPrint
-
-            If DoPreview Then
-                Using dlg As New PrintPreviewDialog()
-                    dlg.Document = pd
-                    dlg.ShowDialog()
-                End Using
-            Else
-                pd.Print()
-            End If
-            End Using
-
-        Catch ex As Exception
-            MessageBox.Show(ex.Message)
-        End Try
-
-    End Sub
-
-    Private Sub pd_BeginPrint(ByVal sender As Object, ByVal ev As PrintEventArgs)
-        FirstPage = True
-        PrintSummaryStarted = Not PrintSummary
-        PrintSummaryDone = Not PrintSummary
-        PrintDetailsStarted = Not PrintDetails
-        PrintDetailsDone = Not PrintDetails
-        PrintCoefficientsStarted = Not PrintCoefficients
-        PrintCoefficientsDone = Not PrintCoefficients
     End Sub
 
     Private Sub pd_PrintPage(ByVal sender As Object, ByVal ev As System.Drawing.Printing.PrintPageEventArgs)

@@ -16,8 +16,6 @@ Module modPrintSiteIdentification
     Public AddComments As cPrtSiteIDAddComments
 
     Public Sub SendToPrinter(ByVal DoPreview As Boolean)
-        FirstPage = True
-
         Try
 
             Dim pd As New PrintDocument

@@ -17,9 +17,6 @@ Module modPrintTheValleyXSectionTable
     Public Sub SendToPrinter(ByVal DoPreview As Boolean)
         ' sends the output to the printer (screen, default printer)
 
-        FirstPage = True
-        ' Index 0 of AllLines is the header row, so the data rows start at 1.
-        lastlineprinted = 0
         Try
 
             Dim pd As New Printing.PrintDocument
@@ -43,6 +40,7 @@ Module modPrintTheValleyXSectionTable
     Private Sub pd_BeginPrint(ByVal sender As Object, _
                               ByVal ev As System.Drawing.Printing.PrintEventArgs)
         FirstPage = True
+        ' Index 0 of AllLines is the header row, so the data rows start at 1.
         lastlineprinted = 0
     End Sub
 

@@ -12,13 +12,6 @@ Module modPrintValleyStageCalcs
     Private xcol(4) As Single
 
     Public Sub SendToPrinter(ByVal DoPreview As Boolean)
-
-        ' Module fields keep their values between calls, so both must be reset before every print
-        ' or preview.
-        FirstPage = True ' This will determine if we do page headers, etc.
-        ' Index of the last row already printed. AllLines rows 0 and 1 are headers, so starting at
-        ' 1 makes the first page begin with the first data row.
-        lastlineprinted = 1
         Try
             Using pd As New PrintDocument
             pd.PrinterSettings.PrinterName = SelectedPrinter
@@ -39,7 +32,11 @@ Module modPrintValleyStageCalcs
 
     End Sub
     Private Sub pd_BeginPrint(ByVal sender As Object, ByVal ev As PrintEventArgs)
-        FirstPage = True
+        ' Module fields keep their values between calls, so both must be reset before every print
+        ' or preview.
+        FirstPage = True ' This will determine if we do page headers, etc.
+        ' Index of the last row already printed. AllLines rows 0 and 1 are headers, so starting at
+        ' 1 makes the first page begin with the first data row.
         lastlineprinted = 1
     End Sub
     Private Sub pd_PrintPage(ByVal sender As Object, ByVal ev As PrintPageEventArgs)

@@ -10,15 +10,7 @@ Module modPrtPiers
     Private xcol() As Single
     Private lastlineprinted As Integer
 
-    ''' <summary>
-    ''' Resets the paging state before each run. Without this, a second print would resume from the
-    ''' row where the previous run stopped.
-    ''' </summary>
     Public Sub SendToPrinter(ByVal DoPreview As Boolean)
-
-        FirstPage = True
-        lastlineprinted = -1
-
         Try
             Using pd As New System.Drawing.Printing.PrintDocument
             pd.PrinterSettings.PrinterName = SelectedPrinter
@@ -39,6 +31,10 @@ Module modPrtPiers
             MessageBox.Show(ex.Message)
         End Try
     End Sub
+    ''' <summary>
+    ''' Resets the paging state before each run. Without this, a second print would resume from the
+    ''' row where the previous run stopped.
+    ''' </summary>
     Private Sub pd_BeginPrint(ByVal sender As System.Object,
                               ByVal ev As System.Drawing.Printing.PrintEventArgs)
         FirstPage = True

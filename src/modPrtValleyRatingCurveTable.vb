@@ -15,11 +15,6 @@ Module modPrtValleyRatingCurveTable
     Private xcol(6) As Single
     Private lastlineprinted As Integer
     Public Sub SendToPrinter(ByVal DoPreview As Boolean)
-
-        FirstPage = True
-        ' Rows 0 and 1 are the two header lines, so data printing begins at row 2.
-        lastlineprinted = 1
-
         Try
             Using pd As New System.Drawing.Printing.PrintDocument
                 pd.PrinterSettings.PrinterName = SelectedPrinter
@@ -43,6 +38,7 @@ Module modPrtValleyRatingCurveTable
     Private Sub pd_BeginPrint(ByVal sender As System.Object, _
                               ByVal ev As System.Drawing.Printing.PrintEventArgs)
         FirstPage = True
+        ' Rows 0 and 1 are the two header lines, so data printing begins at row 2.
         lastlineprinted = 1
     End Sub
     ''' <summary>
