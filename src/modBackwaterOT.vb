@@ -306,10 +306,11 @@ Module modBackwaterOT
         ' Parameter, R1 and R2 present (Count 3) and j = 3, one column "R3" is added at index 3,
         ' so the name matches the index.
         Do While j > BackwaterCalcsDT.Columns.Count - 1
+            Dim k As Integer = BackwaterCalcsDT.Columns.Count
             newColumn = New DataColumn
             newColumn.AllowDBNull = True
-            newColumn.ColumnName = "R" + BackwaterCalcsDT.Columns.Count.ToString()
-            newColumn.Caption = "R" + BackwaterCalcsDT.Columns.Count.ToString()
+            newColumn.ColumnName = "R" + k.ToString()
+            newColumn.Caption = "R" + k.ToString()
             newColumn.DataType = Type.GetType("System.String")
             newColumn.DefaultValue = ""
             BackwaterCalcsDT.Columns.Add(newColumn)
@@ -318,10 +319,10 @@ Module modBackwaterOT
             ' The grid column is styled by index straight after the table column is added, so this
             ' relies on the grid already holding a bound column at the new column's index. Header text is left
             ' alone because the name and the caption are the same text.
-            frmBackwaterOT1.dgBackWaterOT.Columns(BackwaterCalcsDT.Columns.Count - 1).SortMode = Windows.Forms.DataGridViewColumnSortMode.NotSortable
+            frmBackwaterOT1.dgBackWaterOT.Columns(k).SortMode = Windows.Forms.DataGridViewColumnSortMode.NotSortable
             'This will get the alignment of the Q flow results columns to uniform, once all the columns are made they'll also need to have this performed to them
-            frmBackwaterOT1.dgBackWaterOT.Columns(BackwaterCalcsDT.Columns.Count - 1).DefaultCellStyle.Alignment = Windows.Forms.DataGridViewContentAlignment.MiddleRight
-            frmBackwaterOT1.dgBackWaterOT.Columns(BackwaterCalcsDT.Columns.Count - 1).HeaderCell.Style.Alignment = Windows.Forms.DataGridViewContentAlignment.MiddleRight
+            frmBackwaterOT1.dgBackWaterOT.Columns(k).DefaultCellStyle.Alignment = Windows.Forms.DataGridViewContentAlignment.MiddleRight
+            frmBackwaterOT1.dgBackWaterOT.Columns(k).HeaderCell.Style.Alignment = Windows.Forms.DataGridViewContentAlignment.MiddleRight
         Loop
 
         'Assign the value.

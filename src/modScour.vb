@@ -640,11 +640,12 @@ Module modScour
         ' Each new column is named from its own index, so a saved result that skips blank cells
         ' may add several columns. Example: with columns 0 and 1 present, j = 3 adds "R2" and "R3".
         While (j > ScourSummaryResultsDT.Columns.Count - 1)
+            Dim k As Integer = ScourSummaryResultsDT.Columns.Count
             Dim DC As DataColumn
             DC = New DataColumn
             DC.AllowDBNull = True
-            DC.ColumnName = "R" & ScourSummaryResultsDT.Columns.Count.ToString
-            DC.Caption = "R" & ScourSummaryResultsDT.Columns.Count.ToString
+            DC.ColumnName = "R" & k.ToString
+            DC.Caption = "R" & k.ToString
             DC.DataType = System.Type.GetType("System.String")
             DC.DefaultValue = ""
             ScourSummaryResultsDT.Columns.Add(DC)
@@ -653,9 +654,9 @@ Module modScour
             ' The grid column at the new index exists only because the bound grid adds a column when
             ' the table gains one. Its header is not set from Caption here; Caption and name are the
             ' same text.
-            frmScour1.dgScourSummaryResults.Columns(ScourSummaryResultsDT.Columns.Count - 1).SortMode = DataGridViewColumnSortMode.NotSortable
-            frmScour1.dgScourSummaryResults.Columns(ScourSummaryResultsDT.Columns.Count - 1).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-            frmScour1.dgScourSummaryResults.Columns(ScourSummaryResultsDT.Columns.Count - 1).HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
+            frmScour1.dgScourSummaryResults.Columns(k).SortMode = DataGridViewColumnSortMode.NotSortable
+            frmScour1.dgScourSummaryResults.Columns(k).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+            frmScour1.dgScourSummaryResults.Columns(k).HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
 
         End While
         ' Values are trimmed before storage. The cell is a string, so no number conversion happens
@@ -672,18 +673,19 @@ Module modScour
             ScourDetailsDT.Rows.Add(DR)
         End While
         While (j > ScourDetailsDT.Columns.Count - 1)
+            Dim k As Integer = ScourDetailsDT.Columns.Count
             Dim DC As DataColumn
             DC = New DataColumn
             DC.AllowDBNull = True
-            DC.ColumnName = "R" & ScourDetailsDT.Columns.Count.ToString
-            DC.Caption = "R" & ScourDetailsDT.Columns.Count.ToString
+            DC.ColumnName = "R" & k.ToString
+            DC.Caption = "R" & k.ToString
             DC.DataType = System.Type.GetType("System.String")
             DC.DefaultValue = ""
             ScourDetailsDT.Columns.Add(DC)
             BindGridToTable(frmScour1.dgScourDetails, ScourDetailsDT)
-            frmScour1.dgScourDetails.Columns(ScourDetailsDT.Columns.Count - 1).SortMode = DataGridViewColumnSortMode.NotSortable
-            frmScour1.dgScourDetails.Columns(ScourDetailsDT.Columns.Count - 1).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-            frmScour1.dgScourDetails.Columns(ScourDetailsDT.Columns.Count - 1).HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
+            frmScour1.dgScourDetails.Columns(k).SortMode = DataGridViewColumnSortMode.NotSortable
+            frmScour1.dgScourDetails.Columns(k).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+            frmScour1.dgScourDetails.Columns(k).HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
         End While
         ScourDetailsDT.Rows(i)(j) = tmptext.Trim
     End Sub
@@ -697,19 +699,20 @@ Module modScour
             DTScourPierCoefficents.Rows.Add(DR)
         End While
         While (j > DTScourPierCoefficents.Columns.Count - 1)
+            Dim k As Integer = DTScourPierCoefficents.Columns.Count
             Dim DC As DataColumn
             DC = New DataColumn
             DC.AllowDBNull = True
-            DC.ColumnName = "R" & DTScourPierCoefficents.Columns.Count.ToString
-            DC.Caption = "R" & DTScourPierCoefficents.Columns.Count.ToString
+            DC.ColumnName = "R" & k.ToString
+            DC.Caption = "R" & k.ToString
             DC.DataType = System.Type.GetType("System.String")
             DC.DefaultValue = ""
             DTScourPierCoefficents.Columns.Add(DC)
             BindGridToTable(frmScour1.dgPierCoefficients, DTScourPierCoefficents)
 
-            frmScour1.dgPierCoefficients.Columns(DTScourPierCoefficents.Columns.Count - 1).SortMode = DataGridViewColumnSortMode.NotSortable
-            frmScour1.dgPierCoefficients.Columns(DTScourPierCoefficents.Columns.Count - 1).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-            frmScour1.dgPierCoefficients.Columns(DTScourPierCoefficents.Columns.Count - 1).HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
+            frmScour1.dgPierCoefficients.Columns(k).SortMode = DataGridViewColumnSortMode.NotSortable
+            frmScour1.dgPierCoefficients.Columns(k).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+            frmScour1.dgPierCoefficients.Columns(k).HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
         End While
         DTScourPierCoefficents.Rows(i)(j) = tmptext.Trim
     End Sub

@@ -663,11 +663,12 @@ Module modScourOT
         ' Adds columns one per pass until index j exists. Each new column is named "R" plus its own
         ' index, so a jump of two past the last column adds two columns with different names.
         Do Until j <= ScourSummaryResultsDT.Columns.Count - 1
+            Dim k As Integer = ScourSummaryResultsDT.Columns.Count
             Dim myColumn As DataColumn
             myColumn = New DataColumn()
             myColumn.AllowDBNull = True
-            myColumn.ColumnName = "R" + ScourSummaryResultsDT.Columns.Count.ToString
-            myColumn.Caption = "R" + ScourSummaryResultsDT.Columns.Count.ToString
+            myColumn.ColumnName = "R" + k.ToString
+            myColumn.Caption = "R" + k.ToString
             myColumn.DataType = System.Type.GetType("System.String")
             myColumn.DefaultValue = ""
             ScourSummaryResultsDT.Columns.Add(myColumn)
@@ -675,9 +676,9 @@ Module modScourOT
 
             ' The table is bound to the grid, so adding the column gives the grid a matching
             ' column at the new index. It gets the same styling as the columns set up at startup.
-            frmScourOT1.dgScourSummaryResults.Columns(ScourSummaryResultsDT.Columns.Count - 1).SortMode = DataGridViewColumnSortMode.NotSortable
-            frmScourOT1.dgScourSummaryResults.Columns(ScourSummaryResultsDT.Columns.Count - 1).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-            frmScourOT1.dgScourSummaryResults.Columns(ScourSummaryResultsDT.Columns.Count - 1).HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
+            frmScourOT1.dgScourSummaryResults.Columns(k).SortMode = DataGridViewColumnSortMode.NotSortable
+            frmScourOT1.dgScourSummaryResults.Columns(k).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+            frmScourOT1.dgScourSummaryResults.Columns(k).HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
 
         Loop
 
@@ -696,19 +697,20 @@ Module modScourOT
         Loop
 
         Do Until j <= ScourDetailsDT.Columns.Count - 1
+            Dim k As Integer = ScourDetailsDT.Columns.Count
             Dim myColumn As DataColumn
             myColumn = New DataColumn()
             myColumn.AllowDBNull = True
-            myColumn.ColumnName = "R" + ScourDetailsDT.Columns.Count.ToString
-            myColumn.Caption = "R" + ScourDetailsDT.Columns.Count.ToString
+            myColumn.ColumnName = "R" + k.ToString
+            myColumn.Caption = "R" + k.ToString
             myColumn.DataType = System.Type.GetType("System.String")
             myColumn.DefaultValue = ""
             ScourDetailsDT.Columns.Add(myColumn)
             BindGridToTable(frmScourOT1.dgScourDetails, ScourDetailsDT)
 
-            frmScourOT1.dgScourDetails.Columns(ScourDetailsDT.Columns.Count - 1).SortMode = DataGridViewColumnSortMode.NotSortable
-            frmScourOT1.dgScourDetails.Columns(ScourDetailsDT.Columns.Count - 1).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-            frmScourOT1.dgScourDetails.Columns(ScourDetailsDT.Columns.Count - 1).HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
+            frmScourOT1.dgScourDetails.Columns(k).SortMode = DataGridViewColumnSortMode.NotSortable
+            frmScourOT1.dgScourDetails.Columns(k).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+            frmScourOT1.dgScourDetails.Columns(k).HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
 
         Loop
 
@@ -727,19 +729,20 @@ Module modScourOT
         Loop
 
         Do Until j <= DTScourPierCoefficents.Columns.Count - 1
+            Dim k As Integer = DTScourPierCoefficents.Columns.Count
             Dim myColumn As DataColumn
             myColumn = New DataColumn()
             myColumn.AllowDBNull = True
-            myColumn.ColumnName = "R" + DTScourPierCoefficents.Columns.Count.ToString
-            myColumn.Caption = "R" + DTScourPierCoefficents.Columns.Count.ToString
+            myColumn.ColumnName = "R" + k.ToString
+            myColumn.Caption = "R" + k.ToString
             myColumn.DataType = System.Type.GetType("System.String")
             myColumn.DefaultValue = ""
             DTScourPierCoefficents.Columns.Add(myColumn)
             BindGridToTable(frmScourOT1.dgPierCoefficients, DTScourPierCoefficents)
 
-            frmScourOT1.dgPierCoefficients.Columns(DTScourPierCoefficents.Columns.Count - 1).SortMode = DataGridViewColumnSortMode.NotSortable
-            frmScourOT1.dgPierCoefficients.Columns(DTScourPierCoefficents.Columns.Count - 1).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-            frmScourOT1.dgPierCoefficients.Columns(DTScourPierCoefficents.Columns.Count - 1).HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
+            frmScourOT1.dgPierCoefficients.Columns(k).SortMode = DataGridViewColumnSortMode.NotSortable
+            frmScourOT1.dgPierCoefficients.Columns(k).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+            frmScourOT1.dgPierCoefficients.Columns(k).HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
 
         Loop
 
