@@ -120,10 +120,11 @@ Public Class cPrtComments
             y += lineshift
             ev.Graphics.DrawString(printlines(i), PrintFont, Brushes.Black, x, y, sf)
             lastlineprinted = i
-            If lastlineprinted >= numprintlines Then PrintDone = True : ypos = y : Exit Sub
+            ypos = y
+            If lastlineprinted >= numprintlines Then PrintDone = True : Exit Sub
             ' Stops when the next line would pass pageend. lastlineprinted keeps the position,
             ' so the next page's call resumes at the following line.
-            If y + lineshift > pageend Then ypos = y : Exit Sub 'out of room on this page
+            If y + lineshift > pageend Then Exit Sub 'out of room on this page
         Next
         ypos = y
     End Sub
